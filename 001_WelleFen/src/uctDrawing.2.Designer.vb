@@ -1,0 +1,67 @@
+Partial Class uctDrawing
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents Panel1_frame As System.Windows.Forms.Panel
+    Friend WithEvents pnlLayerTable As System.Windows.Forms.Panel
+    Friend WithEvents btnLayerTablePanelClose As System.Windows.Forms.Button
+    Friend WithEvents btnLayerTableMove As System.Windows.Forms.Button
+    Friend WithEvents dgvLayerTable As System.Windows.Forms.DataGridView
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ToolStrip4 As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnLayerUp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnLayerDown As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnLayerAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnLayerDel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnLayerMerge As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnLayerVisibleAllOn As System.Windows.Forms.ToolStripButton
+    Friend WithEvents pnlSelectItem As System.Windows.Forms.Panel
+    Friend WithEvents lblPercentage As System.Windows.Forms.Label
+    Friend WithEvents TrackBar1 As System.Windows.Forms.TrackBar
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents lblImageInfo As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents lstSelectItem As System.Windows.Forms.ListBox
+    Friend WithEvents lblStampInfo As System.Windows.Forms.Label
+    Friend WithEvents pbxStamp As System.Windows.Forms.PictureBox
+    Friend WithEvents pbxImage As System.Windows.Forms.PictureBox
+    Friend WithEvents lsvImage As System.Windows.Forms.ListView
+    Friend WithEvents lsvStamp As System.Windows.Forms.ListView
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents lblComment As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
+    Friend WithEvents lblExtendDrawing As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents btnCopy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnOnHorizontalLine As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnOnVerticalLine As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents lblLayer As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents btnLayer As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents lblBasicDrawing As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents btnDefault As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnStamp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnText As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnLine As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnArrow As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnCircle As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnCircleFrame As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnSquare As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnSquareFrame As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnTable As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnColor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnDrawWidth As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnTransparent As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnCurrentDrawing As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnSelectImage As System.Windows.Forms.ToolStripButton
+    Friend WithEvents lblImageName As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents btnSelectStamp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents lblStampName As System.Windows.Forms.ToolStripLabel
+
+End Class

@@ -596,6 +596,15 @@ Partial Public Class uctDrawing
 
     End Sub
 
+    Private Sub btnLayerTableMove_MouseDown(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles btnLayerTableMove.MouseDown
+        ' The panel position and the cursor position (screen coordinates) at the press are the
+        ' base that MouseMove adds the cursor's movement to.
+        m_blnLayerTablePanelMove = True
+        m_pntLayerTablePanel = Me.pnlLayerTable.Location
+        m_pntCurrentCursor = System.Windows.Forms.Cursor.Position
+
+    End Sub
+
     Private Sub btnLayerTableMove_MouseMove(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles btnLayerTableMove.MouseMove
         If m_blnLayerTablePanelMove = True Then
             ' New location is the stored panel position plus the cursor's movement in screen

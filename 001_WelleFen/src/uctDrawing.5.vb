@@ -625,6 +625,185 @@ Partial Public Class uctDrawing
     End Function
 
     '******************************************************************************
+    'ファンクション名: fblnDraw_Object_Sub
+    '
+    '機能: 描画オブジェクトを描画する（fblnDraw_Object の本体）
+    '      テキスト・テーブルの新規描画時は入力を求め、描画データ構造体へ設定する
+    '
+    'パラメータ     ByVal g As System.Drawing.Graphics     - 描画先グラフィックス
+    '               ByVal enmCurDraw As ENUM_DRAWINGTYPE   - 描画モード
+    '               ByRef datStructure As stcDrawData      - 描画データ構造体
+    '               ByVal blnReDraw As Boolean             - 再描画
+    '               ByVal g2 As System.Drawing.Graphics    - 補助描画先（Nothing可）
+    '
+    '戻り値: True - 描画した, False - 描画しなかった（キャンセル・描画対象外）
+    '
+    '備考: 四角・円の intPosX2, intPosY2 は幅と高さ
+    '******************************************************************************
+    Private Function fblnDraw_Object_Sub(ByVal g As System.Drawing.Graphics, _
+                                         ByVal enmCurDraw As ENUM_DRAWINGTYPE, _
+                                         ByRef datStructure As stcDrawData, _
+                                         ByVal blnReDraw As Boolean, _
+                                         ByVal g2 As System.Drawing.Graphics) As Boolean
+
+        Dim sdcColor As Color = clsCom._GetColor(datStructure.strDrawColor)
+        Dim pen As New Pen(sdcColor, datStructure.intDrawWidth)
+        Dim penShadow As New Pen(COLOR_SHADOW, datStructure.intDrawWidth)
+        Dim rct As New Rectangle(datStructure.intPosX, datStructure.intPosY, datStructure.intPosX2, datStructure.intPosY2)
+        Dim rctShadow As Rectangle = rct
+        rctShadow.Offset(m_intShadowPosX, m_intShadowPosY)
+
+        With datStructure
+            Select Case enmCurDraw
+                Case ENUM_DRAWINGTYPE.DRAW_LINES, ENUM_DRAWINGTYPE.DRAW_ARROW
+                    '矢印は終点に矢を描く
+                    If enmCurDraw = ENUM_DRAWINGTYPE.DRAW_ARROW Then
+                        pen.CustomEndCap = New Drawing2D.AdjustableArrowCap(4, 4)
+                        penShadow.CustomEndCap = pen.CustomEndCap
+                    End If
+                    If .blnShadow Then g.DrawLine(penShadow, .intPosX + m_intShadowPosX, .intPosY + m_intShadowPosY, .intPosX2 + m_intShadowPosX, .intPosY2 + m_intShadowPosY)
+                    g.DrawLine(pen, .intPosX, .intPosY, .intPosX2, .intPosY2)
+                Case ENUM_DRAWINGTYPE.DRAW_SQUARE_FRAME
+                    If .blnShadow Then g.DrawRectangle(penShadow, rctShadow)
+                    g.DrawRectangle(pen, rct)
+                Case ENUM_DRAWINGTYPE.DRAW_SQUARE
+                    If .blnShadow Then g.FillRectangle(New SolidBrush(COLOR_SHADOW), rctShadow)
+                    g.FillRectangle(New SolidBrush(Color.FromArgb(.intDrawTransparent, sdcColor)), rct)
+                Case ENUM_DRAWINGTYPE.DRAW_CIRCLE_FRAME
+                    If .blnShadow Then g.DrawEllipse(penShadow, rctShadow)
+                    g.DrawEllipse(pen, rct)
+                Case ENUM_DRAWINGTYPE.DRAW_CIRCLE
+                    If .blnShadow Then g.FillEllipse(New SolidBrush(COLOR_SHADOW), rctShadow)
+                    g.FillEllipse(New SolidBrush(Color.FromArgb(.intDrawTransparent, sdcColor)), rct)
+                Case ENUM_DRAWINGTYPE.DRAW_STAMP
+                    Dim imgStamp As Image = _GetImage(letStampPath, .strStampName)
+                    If IsNothing(imgStamp) Then Return False
+                    'クリック位置を起点に回転（中央またはイメージの左上をクリック位置に合わせる）
+                    Dim gstState As Drawing2D.GraphicsState = g.Save()
+                    g.TranslateTransform(.intPosX, .intPosY)
+                    g.RotateTransform(.intStampDirection)
+                    If .intStampClickPoint = ENUM_CLICKPOINT.CLICK_CENTER Then
+                        g.DrawImage(imgStamp, -(imgStamp.Width \ 2), -(imgStamp.Height \ 2), imgStamp.Width, imgStamp.Height)
+                    Else
+                        g.DrawImage(imgStamp, 0, 0, imgStamp.Width, imgStamp.Height)
+                    End If
+                    g.Restore(gstState)
+                    imgStamp.Dispose()
+                Case ENUM_DRAWINGTYPE.text_text, ENUM_DRAWINGTYPE.DRAW_SELECTWORD, ENUM_DRAWINGTYPE.DRAW_TABLE
+                    '新規の場合は入力（再描画は登録済みの内容）
+                    If blnReDraw = False AndAlso fblnInput_DrawText(enmCurDraw, datStructure) = False Then Return False
+
+                    Dim fntText As New Font(.strDrawText_FontName, .sngDrawText_FontSize, clsCom._GetFontStyle(.intDrawText_FontStyle))
+                    If enmCurDraw = ENUM_DRAWINGTYPE.DRAW_TABLE Then
+                        Dim objTable As New uctDrawTexts.CLASS_TABLEINFO
+                        Dim szTable As New Size
+                        objTable.fntFont = fntText
+                        objTable.blnTitleColor = .blnViewTitleColor
+                        objTable.blnBackColor = .blnViewBackColor
+                        objTable.blnOnFrameLine = .blnOnFrameLine
+                        objTable.blnOnHorizontalLine = .blnOnHorizontalLine
+                        objTable.blnOnVerticalLine = .blnOnVerticalLine
+                        objTable.blnWordWrap = .blnWordWrap
+                        objTable.sdcForeColor = clsCom._GetColor(.strDrawText_ForeColor)
+                        objTable.sdcBackColor = clsCom._GetColor(.strBackColor)
+                        objTable.sdcTitleColor = clsCom._GetColor(.strTitleColor)
+                        objTable.sdcLineColor = clsCom._GetColor(.strLineColor)
+                        objTable.aryText = New ArrayList(Split(.strTableText, uctDrawTexts.TABLE_SEPERATING_STRINGS2))
+                        objTable.aryWidth = New ArrayList
+                        If .strTableWidth <> "" Then objTable.aryWidth.AddRange(Split(.strTableWidth, uctDrawTexts.TABLE_SEPERATING_STRINGS2))
+                        uctDrawTexts._DrawTable(g, IIf(IsNothing(g2), g, g2), .intPosX, .intPosY, objTable, szTable)
+                    Else
+                        If .blnShadow Then uctDrawTexts._DrawText(g, .intPosX + m_intShadowPosX, .intPosY + m_intShadowPosY, .strTextText, fntText, COLOR_SHADOW)
+                        uctDrawTexts._DrawText(g, .intPosX, .intPosY, .strTextText, fntText, clsCom._GetColor(.strDrawText_ForeColor))
+                    End If
+                Case Else
+                    '描画なし・範囲操作など
+                    Return False
+            End Select
+        End With
+
+        Return True
+
+    End Function
+
+    '******************************************************************************
+    'ファンクション名: fblnInput_DrawText
+    '
+    '機能: テキスト・テーブルの内容をホスト（Event_CalledDrawingText/Table）または
+    '      frmDrawTexts から受け取り、描画データ構造体へ設定する
+    '
+    'パラメータ     ByVal enmCurDraw As ENUM_DRAWINGTYPE   - 描画モード
+    '               ByRef datStructure As stcDrawData      - 描画データ構造体
+    '
+    '戻り値: True - 入力あり, False - キャンセル
+    '
+    '備考:
+    '******************************************************************************
+    Private Function fblnInput_DrawText(ByVal enmCurDraw As ENUM_DRAWINGTYPE, ByRef datStructure As stcDrawData) As Boolean
+
+        Dim strText As String = ""
+        Dim fntText As Font = letDrawFont
+        Dim sdcColor As Color = letDrawColor
+        Dim blnCancel As Boolean = False
+        Dim blnUsingBasic As Boolean = True
+        Dim blnTable As Boolean = (enmCurDraw = ENUM_DRAWINGTYPE.DRAW_TABLE)
+
+        If blnTable Then
+            RaiseEvent Event_CalledDrawingTable(strText, fntText, sdcColor, blnCancel, blnUsingBasic)
+        Else
+            RaiseEvent Event_CalledDrawingText(strText, fntText, sdcColor, blnCancel, blnUsingBasic)
+        End If
+        If blnCancel Then Return False
+
+        With datStructure
+            If blnUsingBasic Then
+                '標準の入力ダイアログ
+                Using frmInput As New frmDrawTexts
+                    frmInput.letDrawText = Not blnTable
+                    frmInput.letOption = blnTable
+                    frmInput.letFont = fntText
+                    frmInput.letForeColor = clsCom._GetRGB(sdcColor)
+                    frmInput.letText = strText
+                    frmInput.letArrayText = New ArrayList(Split(strText, vbCrLf))
+                    frmInput.ShowDialog()
+                    If frmInput.letCancel Then Return False
+
+                    fntText = frmInput.letFont
+                    sdcColor = clsCom._GetColor(frmInput.letForeColor)
+                    If blnTable Then
+                        strText = Join(frmInput.letArrayText.ToArray(), vbCrLf)
+                        .blnViewTitleColor = frmInput.letViewTitleColor
+                        .blnViewBackColor = frmInput.letViewBackColor
+                        .blnOnFrameLine = frmInput.letOnFrameLine
+                        .blnOnHorizontalLine = frmInput.letOnHorizontalLine
+                        .blnOnVerticalLine = frmInput.letOnVerticalLine
+                        .blnWordWrap = frmInput.letWordWrap
+                        .strBackColor = frmInput.letBackColor
+                        .strTitleColor = frmInput.letTitleColor
+                        .strLineColor = frmInput.letLineColor
+                        .strTableWidth = Join(frmInput.letArrayWidth.ToArray(), uctDrawTexts.TABLE_SEPERATING_STRINGS2)
+                    Else
+                        strText = frmInput.letText
+                    End If
+                End Using
+            End If
+
+            .strDrawText_FontName = fntText.Name
+            .sngDrawText_FontSize = fntText.Size
+            .intDrawText_FontStyle = clsCom._GetFontStyleNum(fntText.Style)
+            .strDrawText_ForeColor = clsCom._GetRGB(sdcColor)
+            If blnTable Then
+                .strTableText = Replace(strText, vbCrLf, uctDrawTexts.TABLE_SEPERATING_STRINGS2)
+            Else
+                .strTextText = strText
+            End If
+        End With
+
+        Return True
+
+    End Function
+
+    '******************************************************************************
     'ファンクション名: fblnSet_DrawDat
     '
     '機能: 描画データ（DataTable）へデータを追加する

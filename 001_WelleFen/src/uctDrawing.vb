@@ -30,7 +30,7 @@ Partial Public Class uctDrawing
 
     ''' <summary>
     ''' Size and Color structures cannot be declared Const in Visual Basic, so these are plain
-    ''' fields. They stay at their default values until code assigns them.
+    ''' fields, assigned in Sub New.
     ''' </summary>
     Private SIZE_IMAGELIST As System.Drawing.Size
     Private COLOR_COODINATESLINE As System.Drawing.Color
@@ -60,13 +60,12 @@ Partial Public Class uctDrawing
     Public Const DEFAULT_FIXED_IMAGENAME As String = "image_def1"
     Public Const DEFAULT_FIXED_STAMPNAME As String = "stamp_def1"
     ''' <summary>
-    ''' This array field is Nothing until it is assigned, so code that reads it must check for
-    ''' Nothing first. Because it is Public, code outside the class can replace its elements.
+    ''' Assigned in Sub New. Because it is Public, code outside the class can replace its elements.
     ''' </summary>
     Public NAMES_EXTENSION() As String           'フォルダから読込み可能な拡張子
     ''' <summary>
-    ''' This array is also Nothing until assigned, and code outside the class can change it because
-    ''' it is Public.
+    ''' The enum names in value order, assigned in Sub New; code outside the class can change it
+    ''' because it is Public.
     ''' </summary>
     Public draw_mode() As String   '描画タイプ
     ''' <summary>
@@ -114,6 +113,31 @@ Partial Public Class uctDrawing
     Public Event Event_CalledDrawingText As Event_CalledDrawingTextEventHandler
     Public Event Event_CalledDrawingTable As Event_CalledDrawingTableEventHandler
     Public Event Event_End As Event_EndEventHandler
+
+    Public Sub New()
+
+        ' この呼び出しは、Windows フォーム デザイナーで必要です。
+        InitializeComponent()
+
+        ' InitializeComponent() 呼び出しの後で初期化を追加します。
+        draw_mode = [Enum].GetNames(GetType(ENUM_DRAWINGTYPE))       '描画タイプ名（値の順）
+        NAMES_EXTENSION = New String() {"*.bmp", "*.jpg", "*.jpeg", "*.png"}
+        SIZE_IMAGELIST = New System.Drawing.Size(64, 48)
+        COLOR_COODINATESLINE = Color.Red
+        COLOR_GRIDLINE = Color.LightGray
+        COLOR_SELECTED_STAMP = Color.LightPink
+        COLOR_TRANSPARENT = Color.Magenta
+        COLOR_SHADOW = Color.FromArgb(96, Color.Black)
+        m_intShadowPosX = 3
+        m_intShadowPosY = 3
+        m_imgImageList = New ImageList()
+        m_imgImageList.ColorDepth = ColorDepth.Depth32Bit
+        m_imgImageList.ImageSize = SIZE_IMAGELIST
+        m_imgStampList = New ImageList()
+        m_imgStampList.ColorDepth = ColorDepth.Depth32Bit
+        m_imgStampList.ImageSize = SIZE_IMAGELIST
+
+    End Sub
 
 #Region "プロパティ"
 

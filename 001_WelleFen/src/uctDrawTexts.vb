@@ -302,6 +302,10 @@ Public Class uctDrawTexts
 
     End Sub
 
+    Private Sub ckbClipBoard_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ckbClipBoard.CheckedChanged
+        m_blnClipBoard = ckbClipBoard.Checked
+    End Sub
+
     Private Sub txtWidth_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtWidth.TextChanged
         If m_intInitialize = True Then
             Exit Sub
@@ -574,6 +578,142 @@ Public Class uctDrawTexts
             ' Each line advances by the measured height plus m_intLinesSpace. With a height of 12,
             ' lines start at y+1, y+17 and y+33.
             intYY += dblHeight + m_intLinesSpace
+        Next
+
+    End Sub
+
+    ''' <summary>
+    ''' Draws the table at intX,intY on g, and on gUse too when it is given. Each line of aryText is a
+    ''' row (the first the title row), cut into cells at TABLE_COLUMNS_SPACE. szSize returns the
+    ''' drawn size: the sum of the column widths by the sum of the row heights.
+    ''' </summary>
+    Public Shared Sub _DrawTable(ByVal g As Graphics, ByVal gUse As Graphics, ByVal intX As Integer, ByVal intY As Integer, _
+                                 ByVal objTableInfo As CLASS_TABLEINFO, ByRef szSize As Size)
+        szSize = New Size(0, 0)
+        If IsNothing(objTableInfo) = True OrElse IsNothing(objTableInfo.aryText) = True OrElse IsNothing(objTableInfo.fntFont) = True Then
+            Exit Sub
+        End If
+        If objTableInfo.aryText.Count = 0 Then
+            Exit Sub
+        End If
+        ' 未設定の色(Color.Empty)は既定色
+        Dim sdcBackColor As Color = IIf(objTableInfo.sdcBackColor.Name <> "0", objTableInfo.sdcBackColor, m_sdcDefaultBackColor)
+        Dim sdcTitleColor As Color = IIf(objTableInfo.sdcTitleColor.Name <> "0", objTableInfo.sdcTitleColor, m_sdcDefaultTitleColor)
+        Dim sdcLineColor As Color = IIf(objTableInfo.sdcLineColor.Name <> "0", objTableInfo.sdcLineColor, m_sdcDefaultLineColor)
+        Dim sdcForeColor As Color = IIf(objTableInfo.sdcForeColor.Name <> "0", objTableInfo.sdcForeColor, m_sdcDefaultForeColor)
+        Dim objFont As Font = objTableInfo.fntFont
+        Dim dblHeight As Single = clsPrintDrawing._GetDrawSizeHeight(Color.Black, objFont)
+
+        'セル分割
+        Dim aryRows As New ArrayList
+        Dim intCols As Integer = 0
+        For Each objLine As Object In objTableInfo.aryText
+            Dim aryCell() As String = Split(CStr(objLine), TABLE_COLUMNS_SPACE)
+            aryRows.Add(aryCell)
+            intCols = Math.Max(intCols, aryCell.Length)
+        Next
+
+        '列幅 (-1 または未指定は列の最大文字幅、最低幅 m_intMininumWidth)
+        Dim aryWidthText() As String = {}
+        If IsNothing(objTableInfo.aryWidth) = False AndAlso objTableInfo.aryWidth.Count > 0 Then
+            aryWidthText = Split(CStr(objTableInfo.aryWidth(0)), TABLE_SEPERATING_STRINGS1)
+        End If
+        Dim intWidth(intCols - 1) As Integer
+        Dim blnSetWidth(intCols - 1) As Boolean
+        For intCol As Integer = 0 To intCols - 1
+            intWidth(intCol) = -1
+            If intCol < aryWidthText.Length AndAlso IsNumeric(aryWidthText(intCol)) = True Then
+                intWidth(intCol) = CInt(aryWidthText(intCol))
+            End If
+            blnSetWidth(intCol) = (intWidth(intCol) <> -1)
+            If blnSetWidth(intCol) = False Then
+                For Each aryCell() As String In aryRows
+                    If intCol < aryCell.Length Then
+                        Dim sngWidth As Single = 0
+                        clsPrintDrawing._GetDrawSizeWidth(aryCell(intCol), objFont, sdcForeColor, "", sngWidth)
+                        intWidth(intCol) = Math.Max(intWidth(intCol), CInt(Math.Ceiling(sngWidth)) + m_intAddStartPosX * 2)
+                    End If
+                Next
+            End If
+            intWidth(intCol) = Math.Max(intWidth(intCol), m_intMininumWidth)
+        Next
+
+        '行毎のセル文字列(折り返し・切り詰め)と行の高さ
+        Dim aryRowLines As New ArrayList
+        Dim intHeight(aryRows.Count - 1) As Integer
+        For intRow As Integer = 0 To aryRows.Count - 1
+            Dim aryCell() As String = aryRows(intRow)
+            Dim aryCellLines(intCols - 1) As ArrayList
+            Dim intLines As Integer = 1
+            For intCol As Integer = 0 To intCols - 1
+                aryCellLines(intCol) = New ArrayList
+                Dim strRest As String = ""
+                If intCol < aryCell.Length Then strRest = aryCell(intCol)
+                Dim sngInner As Single = intWidth(intCol) - m_intAddStartPosX * 2
+                If blnSetWidth(intCol) = True AndAlso objTableInfo.blnWordWrap = True Then
+                    Do While strRest <> ""
+                        Dim strPart As String = clsPrintDrawing._GetDrawStringText(objFont, sdcForeColor, strRest, sngInner, False)
+                        If strPart = "" Then strPart = strRest.Substring(0, 1)
+                        aryCellLines(intCol).Add(strPart)
+                        strRest = strRest.Substring(strPart.Length)
+                    Loop
+                ElseIf blnSetWidth(intCol) = True Then
+                    aryCellLines(intCol).Add(clsPrintDrawing._GetDrawStringText(objFont, sdcForeColor, strRest, sngInner, True))
+                Else
+                    aryCellLines(intCol).Add(strRest)
+                End If
+                intLines = Math.Max(intLines, aryCellLines(intCol).Count)
+            Next
+            aryRowLines.Add(aryCellLines)
+            intHeight(intRow) = m_intAddStartPosY * 2 + CInt(Math.Ceiling(intLines * dblHeight)) + (intLines - 1) * m_intLinesSpace
+        Next
+        szSize = New Size(intWidth.Sum, intHeight.Sum)
+
+        For Each objG As Graphics In New Graphics() {g, gUse}
+            If IsNothing(objG) = True Then
+                Continue For
+            End If
+            '背景色、タイトル行の背景色
+            If objTableInfo.blnBackColor = True Then
+                objG.FillRectangle(New SolidBrush(sdcBackColor), intX, intY, szSize.Width, szSize.Height)
+            End If
+            If objTableInfo.blnTitleColor = True Then
+                objG.FillRectangle(New SolidBrush(sdcTitleColor), intX, intY, szSize.Width, intHeight(0))
+            End If
+            '文字列
+            Dim intYY As Integer = intY
+            For intRow As Integer = 0 To aryRows.Count - 1
+                Dim intXX As Integer = intX
+                For intCol As Integer = 0 To intCols - 1
+                    Dim sngY As Single = intYY + m_intAddStartPosY
+                    For Each strLine As String In aryRowLines(intRow)(intCol)
+                        objG.DrawString(strLine, objFont, New SolidBrush(sdcForeColor), intXX + m_intAddStartPosX, sngY)
+                        sngY += dblHeight + m_intLinesSpace
+                    Next
+                    intXX += intWidth(intCol)
+                Next
+                intYY += intHeight(intRow)
+            Next
+            '罫線(水平線、垂直線、枠線)
+            Dim objPen As New Pen(sdcLineColor, 1)
+            If objTableInfo.blnOnHorizontalLine = True Then
+                intYY = intY
+                For intRow As Integer = 0 To aryRows.Count - 2
+                    intYY += intHeight(intRow)
+                    objG.DrawLine(objPen, intX, intYY, intX + szSize.Width - 1, intYY)
+                Next
+            End If
+            If objTableInfo.blnOnVerticalLine = True Then
+                Dim intXX As Integer = intX
+                For intCol As Integer = 0 To intCols - 2
+                    intXX += intWidth(intCol)
+                    objG.DrawLine(objPen, intXX, intY, intXX, intY + szSize.Height - 1)
+                Next
+            End If
+            If objTableInfo.blnOnFrameLine = True Then
+                objG.DrawRectangle(objPen, intX, intY, szSize.Width - 1, szSize.Height - 1)
+            End If
+            objPen.Dispose()
         Next
 
     End Sub

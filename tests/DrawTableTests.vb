@@ -1,0 +1,106 @@
+Imports WelleFen
+
+''' <summary>
+''' WelleFen.uctDrawTexts: the table drawing (_DrawTable) and frmDrawTexts on screen.
+''' </summary>
+Public Class DrawTableTests
+
+    Private Shared Function fobjInfo(ByVal strWidth As String, ParamArray strLines() As String) As uctDrawTexts.CLASS_TABLEINFO
+        Dim objInfo As New uctDrawTexts.CLASS_TABLEINFO
+        With objInfo
+            .fntFont = New Font(FontFamily.GenericSansSerif, 10)
+            .blnTitleColor = True
+            .blnBackColor = True
+            .blnOnFrameLine = True
+            .blnOnHorizontalLine = True
+            .sdcTitleColor = Color.Red
+            .sdcBackColor = Color.Blue
+            .sdcLineColor = Color.Lime
+            .aryText = New ArrayList(strLines)
+            .aryWidth = New ArrayList From {strWidth}
+        End With
+        Return objInfo
+    End Function
+
+    Private Shared Function fszDraw(ByVal objInfo As uctDrawTexts.CLASS_TABLEINFO, ByVal bmp As Bitmap) As Size
+        Dim szSize As Size
+        Using g As Graphics = Graphics.FromImage(bmp)
+            uctDrawTexts._DrawTable(g, Nothing, 10, 10, objInfo, szSize)
+        End Using
+        Return szSize
+    End Function
+
+    <Fact>
+    Public Sub TwoColumns_SizeColoursAndRulesByTheirFlags()
+        Dim objInfo = fobjInfo("60" & uctDrawTexts.TABLE_SEPERATING_STRINGS1 & "40", "T1＃T2", "a＃b")
+        Dim bmp As New Bitmap(300, 200)
+        Dim szSize As Size = fszDraw(objInfo, bmp)
+        Assert.Equal(100, szSize.Width)
+        ' Two one-line rows of equal height: the horizontal rule lies at half the height.
+        Dim intRule As Integer = 10 + szSize.Height \ 2
+        Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(65, 12).ToArgb)
+        Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(65, 10 + szSize.Height - 3).ToArgb)
+        Assert.Equal(Color.Lime.ToArgb, bmp.GetPixel(65, intRule).ToArgb)
+        Assert.Equal(Color.Lime.ToArgb, bmp.GetPixel(10, intRule + 3).ToArgb)
+        ' The vertical rule is off.
+        Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(70, intRule + 3).ToArgb)
+
+        ' Vertical rule on, a line colour left empty (the default gray), no title colour: the title
+        ' row takes the back colour.
+        objInfo.blnOnVerticalLine = True
+        objInfo.blnTitleColor = False
+        objInfo.sdcLineColor = Color.Empty
+        fszDraw(objInfo, bmp)
+        Assert.Equal(Color.Gray.ToArgb, bmp.GetPixel(70, intRule + 3).ToArgb)
+        Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(65, 12).ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub SetWidth_WrapsWithWordWrap_AndCountsAtLeast32()
+        Dim objInfo = fobjInfo("60" & uctDrawTexts.TABLE_SEPERATING_STRINGS1 & "10", "Title＃T", "a text far wider than sixty＃x")
+        Dim szCut As Size = fszDraw(objInfo, New Bitmap(300, 300))
+        objInfo.blnWordWrap = True
+        Dim szWrap As Size = fszDraw(objInfo, New Bitmap(300, 300))
+        Assert.Equal(60 + 32, szCut.Width)
+        Assert.Equal(60 + 32, szWrap.Width)
+        Assert.True(szWrap.Height > szCut.Height)
+    End Sub
+
+    <Fact>
+    Public Sub DrawTextsDialog_TextMode_OpensOnScreen()
+        Dim frm As New frmDrawTexts
+        frm.letDrawText = True
+        frm.letText = "abc"
+        Dim blnShown As Boolean = False
+        Dim tmr As New Timer With {.Interval = 300}
+        AddHandler tmr.Tick, Sub()
+                                 tmr.Stop()
+                                 blnShown = frm.Visible
+                                 frm.Close()
+                             End Sub
+        tmr.Start()
+        frm.ShowDialog()
+        Assert.True(blnShown)
+        Assert.Equal("テキスト入力", frm.Text)
+        Assert.True(frm.letCancel)
+    End Sub
+
+    <Fact>
+    Public Sub ClipBoardBox_Unchecked_ConfirmLeavesTheClipboard()
+        Clipboard.SetText("before")
+        Dim frm As New frmDrawTexts
+        frm.letDrawText = True
+        frm.letText = "abc"
+        Dim tmr As New Timer With {.Interval = 300}
+        AddHandler tmr.Tick, Sub()
+                                 tmr.Stop()
+                                 CType(frm.Controls.Find("ckbClipBoard", True)(0), CheckBox).Checked = False
+                                 CType(frm.Controls.Find("ToolStrip1", True)(0), ToolStrip).Items("btnConfirm").PerformClick()
+                             End Sub
+        tmr.Start()
+        frm.ShowDialog()
+        Assert.False(frm.letCancel)
+        Assert.Equal("before", Clipboard.GetText())
+    End Sub
+
+End Class

@@ -711,7 +711,7 @@ Partial Public Class uctDrawing
                         objTable.aryText = New ArrayList(Split(.strTableText, uctDrawTexts.TABLE_SEPERATING_STRINGS2))
                         objTable.aryWidth = New ArrayList
                         If .strTableWidth <> "" Then objTable.aryWidth.AddRange(Split(.strTableWidth, uctDrawTexts.TABLE_SEPERATING_STRINGS2))
-                        uctDrawTexts._DrawTable(g, IIf(IsNothing(g2), g, g2), .intPosX, .intPosY, objTable, szTable)
+                        uctDrawTexts._DrawTable(g, g2, .intPosX, .intPosY, objTable, szTable)
                     Else
                         If .blnShadow Then uctDrawTexts._DrawText(g, .intPosX + m_intShadowPosX, .intPosY + m_intShadowPosY, .strTextText, fntText, COLOR_SHADOW)
                         uctDrawTexts._DrawText(g, .intPosX, .intPosY, .strTextText, fntText, clsCom._GetColor(.strDrawText_ForeColor))

@@ -583,8 +583,8 @@ Public Class uctDrawTexts
     End Sub
 
     ''' <summary>
-    ''' Draws the table at intX,intY on g, and on gUse too when it is given. Each line of aryText is a
-    ''' row (the first the title row), cut into cells at TABLE_COLUMNS_SPACE. szSize returns the
+    ''' Draws the table at intX,intY on g (gUse is the second Graphics of the callers, on the same image,
+    ''' and is not drawn on again). Each line of aryText is a row (the first the title row), cut into cells at TABLE_COLUMNS_SPACE. szSize returns the
     ''' drawn size: the sum of the column widths by the sum of the row heights.
     ''' </summary>
     Public Shared Sub _DrawTable(ByVal g As Graphics, ByVal gUse As Graphics, ByVal intX As Integer, ByVal intY As Integer, _
@@ -669,52 +669,47 @@ Public Class uctDrawTexts
         Next
         szSize = New Size(intWidth.Sum, intHeight.Sum)
 
-        For Each objG As Graphics In New Graphics() {g, gUse}
-            If IsNothing(objG) = True Then
-                Continue For
-            End If
-            '背景色、タイトル行の背景色
-            If objTableInfo.blnBackColor = True Then
-                objG.FillRectangle(New SolidBrush(sdcBackColor), intX, intY, szSize.Width, szSize.Height)
-            End If
-            If objTableInfo.blnTitleColor = True Then
-                objG.FillRectangle(New SolidBrush(sdcTitleColor), intX, intY, szSize.Width, intHeight(0))
-            End If
-            '文字列
-            Dim intYY As Integer = intY
-            For intRow As Integer = 0 To aryRows.Count - 1
-                Dim intXX As Integer = intX
-                For intCol As Integer = 0 To intCols - 1
-                    Dim sngY As Single = intYY + m_intAddStartPosY
-                    For Each strLine As String In aryRowLines(intRow)(intCol)
-                        objG.DrawString(strLine, objFont, New SolidBrush(sdcForeColor), intXX + m_intAddStartPosX, sngY)
-                        sngY += dblHeight + m_intLinesSpace
-                    Next
-                    intXX += intWidth(intCol)
+        '背景色、タイトル行の背景色
+        If objTableInfo.blnBackColor = True Then
+            g.FillRectangle(New SolidBrush(sdcBackColor), intX, intY, szSize.Width, szSize.Height)
+        End If
+        If objTableInfo.blnTitleColor = True Then
+            g.FillRectangle(New SolidBrush(sdcTitleColor), intX, intY, szSize.Width, intHeight(0))
+        End If
+        '文字列
+        Dim intYY As Integer = intY
+        For intRow As Integer = 0 To aryRows.Count - 1
+            Dim intXX As Integer = intX
+            For intCol As Integer = 0 To intCols - 1
+                Dim sngY As Single = intYY + m_intAddStartPosY
+                For Each strLine As String In aryRowLines(intRow)(intCol)
+                    g.DrawString(strLine, objFont, New SolidBrush(sdcForeColor), intXX + m_intAddStartPosX, sngY)
+                    sngY += dblHeight + m_intLinesSpace
                 Next
-                intYY += intHeight(intRow)
+                intXX += intWidth(intCol)
             Next
-            '罫線(水平線、垂直線、枠線)
-            Dim objPen As New Pen(sdcLineColor, 1)
-            If objTableInfo.blnOnHorizontalLine = True Then
-                intYY = intY
-                For intRow As Integer = 0 To aryRows.Count - 2
-                    intYY += intHeight(intRow)
-                    objG.DrawLine(objPen, intX, intYY, intX + szSize.Width - 1, intYY)
-                Next
-            End If
-            If objTableInfo.blnOnVerticalLine = True Then
-                Dim intXX As Integer = intX
-                For intCol As Integer = 0 To intCols - 2
-                    intXX += intWidth(intCol)
-                    objG.DrawLine(objPen, intXX, intY, intXX, intY + szSize.Height - 1)
-                Next
-            End If
-            If objTableInfo.blnOnFrameLine = True Then
-                objG.DrawRectangle(objPen, intX, intY, szSize.Width - 1, szSize.Height - 1)
-            End If
-            objPen.Dispose()
+            intYY += intHeight(intRow)
         Next
+        '罫線(水平線、垂直線、枠線)
+        Dim objPen As New Pen(sdcLineColor, 1)
+        If objTableInfo.blnOnHorizontalLine = True Then
+            intYY = intY
+            For intRow As Integer = 0 To aryRows.Count - 2
+                intYY += intHeight(intRow)
+                g.DrawLine(objPen, intX, intYY, intX + szSize.Width - 1, intYY)
+            Next
+        End If
+        If objTableInfo.blnOnVerticalLine = True Then
+            Dim intXX As Integer = intX
+            For intCol As Integer = 0 To intCols - 2
+                intXX += intWidth(intCol)
+                g.DrawLine(objPen, intXX, intY, intXX, intY + szSize.Height - 1)
+            Next
+        End If
+        If objTableInfo.blnOnFrameLine = True Then
+            g.DrawRectangle(objPen, intX, intY, szSize.Width - 1, szSize.Height - 1)
+        End If
+        objPen.Dispose()
 
     End Sub
 

@@ -182,6 +182,8 @@ Public Class clsAcc
             strConst += "Data Source=" & strDBFile & ";"
             strConst += "New=False;"
             strConst += "Compress=True;"
+            ' 共有トランザクション中の select の自前トランザクションは SAVEPOINT になる
+            strConst += "Flags=AllowNestedTransactions;"
 
             Try
                 sqlDBConn = New System.Data.SQLite.SQLiteConnection(strConst)
@@ -1222,8 +1224,8 @@ Public Class clsAcc
     ''' <summary>
     ''' The select here gives m_datDataSet.Tables(0) the column order and types read from the
     ''' database, which fstrMake_SQL walks. Its rows are then cleared and the caller's masked rows
-    ''' are merged in. This select always opens with automatic control, so m_sqlDBConn is replaced
-    ''' by a newly opened connection whatever blnAutoDBControl the caller passed. It also overwrites
+    ''' are merged in. This select runs on the connection already open (the caller's in a shared
+    ''' transaction: a second connection could not read past its lock). It also overwrites
     ''' letSQLCommand, letDataTable and letDBCount, so after a write they hold this select's result,
     ''' not the rows written.
     ''' </summary>
@@ -1237,7 +1239,7 @@ Public Class clsAcc
 
             Me.letSQLCommand = "select * from " & Me.letSQLTable
 
-            If Me.fblnExecute_SQL(c_enmSQLFUNCTION.SELECT_SQL2, True, False) Then
+            If Me.fblnExecute_SQL(c_enmSQLFUNCTION.SELECT_SQL2, False, False) Then
                 m_datDataSet.Tables(0).Rows.Clear()
             End If
 

@@ -74,13 +74,9 @@ Public Class ModalCloser
         m_tmr.Dispose()
     End Sub
 
-    ''' <summary>Clicks a button of a shown form (the designer's controls are Friend).</summary>
-    Public Shared Sub Click(ByVal frm As Form, ByVal strButton As String)
-        CType(frm.Controls.Find(strButton, True)(0), Button).PerformClick()
-    End Sub
-
-    Public Shared Sub SetText(ByVal frm As Form, ByVal strControl As String, ByVal strText As String)
-        frm.Controls.Find(strControl, True)(0).Text = strText
-    End Sub
+    ''' <summary>A control or tool strip item of a form (the designer's members are Friend).</summary>
+    Public Shared Function Item(ByVal frm As Form, ByVal strName As String) As Object
+        Return frm.GetType.GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
+    End Function
 
 End Class

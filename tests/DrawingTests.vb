@@ -30,7 +30,7 @@ Public Class DrawingTests
     End Function
 
     ''' <summary>A stored row on layer "a" of the default image: red, width 5, alpha 128, blue text.</summary>
-    Private Shared Function fdrwAdd(ByVal objDraw As uctDrawing, ByVal enmType As DT, ByVal intX As Integer, ByVal intY As Integer, _
+    Friend Shared Function fdrwAdd(ByVal objDraw As uctDrawing, ByVal enmType As DT, ByVal intX As Integer, ByVal intY As Integer, _
                                     ByVal intX2 As Integer, ByVal intY2 As Integer) As DataRow
         Dim drw As DataRow = objDraw.letDatDraw.NewRow
         ' code02 to item36: layer "a", no links, image, mode, place, colour, width 5, alpha 128, no

@@ -49,6 +49,7 @@ Public Class DatabaseTests
         dtb.Rows(0)("item6") = "z"
         Assert.True(Write("t_record", dtb, Function(o) o._UpdateSQL()))
         Assert.True(Write("t_record", SelectRows("t_record", "code1 = 'Rc'"), Function(o) o._DeleteSQL()))
+        Assert.True(New clsAcc()._VACUUM())
 
         dtb = SelectRows("t_record", "", "item6")
         Assert.Equal({"a", "z"}, dtb.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("item6"))))

@@ -86,6 +86,21 @@ Public Class DrawTableTests
     End Sub
 
     <Fact>
+    Public Sub TableDialog_PreviewFollowsTheTitleColourBox()
+        Dim frm As New frmDrawTexts With {.letDrawText = False, .letOption = True, .letFont = New Font(FontFamily.GenericSansSerif, 10), _
+                                          .letTitleColor = "#FF0000", .letBackColor = "#0000FF", .letLineColor = "#00FF00", .letForeColor = "#000000", _
+                                          .letViewTitleColor = True, .letViewBackColor = True, .letArrayText = New ArrayList From {"T1＃T2", "a＃b"}}
+        frm.Show()
+        Dim ctl As Control = frm.Controls.Find("UctDrawTexts1", True)(0)
+        Dim pic As PictureBox = ctl.Controls.Find("PictureBox1", True)(0)
+        ' The title row of the preview (drawn from 10,10) takes the title colour while the box is on.
+        Assert.Equal(Color.Red.ToArgb, CType(pic.Image, Bitmap).GetPixel(14, 14).ToArgb)
+        CType(ctl.Controls.Find("ckbTitleColor", True)(0), CheckBox).Checked = False
+        Assert.Equal(Color.Blue.ToArgb, CType(pic.Image, Bitmap).GetPixel(14, 14).ToArgb)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ClipBoardBox_Unchecked_ConfirmLeavesTheClipboard()
         Clipboard.SetText("before")
         Dim frm As New frmDrawTexts

@@ -12,13 +12,13 @@ Public Class DrawingTests
     Private Shared ReadOnly m_strFont As String = FontFamily.GenericSansSerif.Name
 
     ''' <summary>The control on a shown form, set up as a host does (key, properties, _ReLoad).</summary>
-    Private Shared Function fobjHost(ByRef frm As Form) As uctDrawing
+    Friend Shared Function fobjHost(ByRef frm As Form, Optional ByVal strImagePath As String = "", Optional ByVal strStampPath As String = "") As uctDrawing
         frm = New Form With {.Width = 900, .Height = 800}
         Dim objDraw As New uctDrawing With {.Dock = DockStyle.Fill}
         frm.Controls.Add(objDraw)
         objDraw.letUsingKey = "<CONTROL_KEY>8"
-        objDraw.letImagePath = ""
-        objDraw.letStampPath = ""
+        objDraw.letImagePath = strImagePath
+        objDraw.letStampPath = strStampPath
         objDraw.letLayerOn = True
         objDraw.letDrawFont = New Font(m_strFont, 12)
         objDraw.letDrawColor = Color.Red
@@ -45,20 +45,20 @@ Public Class DrawingTests
         Return drw
     End Function
 
-    Private Shared Sub sAssertColor(ByVal strRGB As String, ByVal sdcActual As Color)
+    Friend Shared Sub sAssertColor(ByVal strRGB As String, ByVal sdcActual As Color)
         Dim sdcExpected As Color = ColorTranslator.FromHtml(strRGB)
         Assert.True(Math.Abs(CInt(sdcExpected.R) - sdcActual.R) < 4 AndAlso Math.Abs(CInt(sdcExpected.G) - sdcActual.G) < 4 AndAlso _
                     Math.Abs(CInt(sdcExpected.B) - sdcActual.B) < 4, strRGB & " expected, " & sdcActual.ToString & " found")
     End Sub
 
     ''' <summary>Raises a mouse event of a child control the way a user's mouse does.</summary>
-    Private Shared Sub sMouse(ByVal ctl As Control, ByVal strEvent As String, ByVal intX As Integer, ByVal intY As Integer, _
+    Friend Shared Sub sMouse(ByVal ctl As Control, ByVal strEvent As String, ByVal intX As Integer, ByVal intY As Integer, _
                               Optional ByVal enmButton As MouseButtons = MouseButtons.Left)
         GetType(Control).GetMethod("On" & strEvent, BindingFlags.Instance Or BindingFlags.NonPublic) _
             .Invoke(ctl, {New MouseEventArgs(enmButton, 1, intX, intY, 0)})
     End Sub
 
-    Private Shared Function fbmpCanvas(ByVal objDraw As uctDrawing) As Bitmap
+    Friend Shared Function fbmpCanvas(ByVal objDraw As uctDrawing) As Bitmap
         Return CType(CType(objDraw.Controls.Find("PictureBox1", True)(0), PictureBox).Image, Bitmap)
     End Function
 

@@ -74,8 +74,8 @@ Public Class ModalCloser
         m_tmr.Dispose()
     End Sub
 
-    ''' <summary>A control or tool strip item of a form (the designer's members are Friend).</summary>
-    Public Shared Function Item(ByVal frm As Form, ByVal strName As String) As Object
+    ''' <summary>A control or tool strip item of a form or user control (the designer's members are Friend).</summary>
+    Public Shared Function Item(ByVal frm As Control, ByVal strName As String) As Object
         Return frm.GetType.GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
     End Function
 

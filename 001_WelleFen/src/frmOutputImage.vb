@@ -218,11 +218,11 @@ Public Class frmOutputImage
         If Me.letImage.Count = 1 Then
             '単一のイメージ
             strPath = Me.txtFolder.Text
-            ' The folder may be typed with or without a trailing backslash, and one is added only
+            ' The folder may be typed with or without a trailing separator, and one is added only
             ' when it is missing. "C:\out" and "C:\out\" both give "C:\out\draw.png". The earlier
             ' empty check keeps Substring in range.
-            If strPath.Substring(strPath.Length - 1, 1) <> "\" Then
-                strPath = strPath & "\"
+            If strPath.Substring(strPath.Length - 1, 1) <> System.IO.Path.DirectorySeparatorChar Then
+                strPath = strPath & System.IO.Path.DirectorySeparatorChar
             End If
             strPath = strPath & Me.txtFileName.Text & "." & Me.cmbExtension.Text
             Call Me.letImage(0).Save(strPath)
@@ -232,8 +232,8 @@ Public Class frmOutputImage
             Dim inti As Integer = 1
             For Each DrawImage As Image In Me.letImage
                 strPath = Me.txtFolder.Text
-                If strPath.Substring(strPath.Length - 1, 1) <> "\" Then
-                    strPath = strPath & "\"
+                If strPath.Substring(strPath.Length - 1, 1) <> System.IO.Path.DirectorySeparatorChar Then
+                    strPath = strPath & System.IO.Path.DirectorySeparatorChar
                 End If
                 ' With several images each file gets a three-digit counter starting at 1. For
                 ' example, name "draw" with "png" gives draw_001.png, draw_002.png and so on; past

@@ -124,6 +124,7 @@ Public Class DrawingToolsTests
         Assert.Equal(New Size(40, 30), D.fbmpCanvas(objDraw).Size)
         D.sAssertColor("#0000FF", D.fbmpCanvas(objDraw).GetPixel(20, 15))
         frm.Dispose()
+        Directory.Delete(strPath, True)
     End Sub
 
     <Fact>
@@ -160,6 +161,7 @@ Public Class DrawingToolsTests
             D.sAssertColor("#FF0000", bmp.GetPixel(50, 130))
         End Using
         frm.Dispose()
+        Directory.Delete(strFolder, True)
     End Sub
 
 End Class

@@ -583,9 +583,10 @@ Public Class uctDrawTexts
     End Sub
 
     ''' <summary>
-    ''' Draws the table at intX,intY on g (gUse is the second Graphics of the callers, on the same image,
-    ''' and is not drawn on again). Each line of aryText is a row (the first the title row), cut into cells at TABLE_COLUMNS_SPACE. szSize returns the
-    ''' drawn size: the sum of the column widths by the sum of the row heights.
+    ''' Draws the table at intX,intY on g (gUse, the callers' second Graphics on the same image, is
+    ''' not drawn on again). Each line of aryText is a row (the first the title row), cut into cells
+    ''' at TABLE_COLUMNS_SPACE. szSize returns the drawn size: the sum of the column widths by the
+    ''' sum of the row heights.
     ''' </summary>
     Public Shared Sub _DrawTable(ByVal g As Graphics, ByVal gUse As Graphics, ByVal intX As Integer, ByVal intY As Integer, _
                                  ByVal objTableInfo As CLASS_TABLEINFO, ByRef szSize As Size)

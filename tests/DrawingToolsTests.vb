@@ -75,6 +75,28 @@ Public Class DrawingToolsTests
     End Sub
 
     <Fact>
+    Public Sub LayerAdd_TheNewLayerIsTheOnlySelectedAndCurrent()
+        Dim frm As Form = Nothing
+        Dim objDraw As uctDrawing = D.fobjHost(frm)
+        sClick(objDraw, "btnLayerAdd")
+        Assert.Equal(1, CType(objDraw.Controls.Find("dgvLayerTable", True)(0), DataGridView).SelectedRows.Count)
+        Assert.Equal("レイヤーB", CType(ModalCloser.Item(objDraw, "btnLayer"), ToolStripItem).Text)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub LayerRename_IsWrittenToTheLayerTableText()
+        Dim frm As Form = Nothing
+        Dim objDraw As uctDrawing = D.fobjHost(frm)
+        Dim dgv As DataGridView = objDraw.Controls.Find("dgvLayerTable", True)(0)
+        dgv(3, 0).Value = "背景"
+        GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+            .Invoke(dgv, {New DataGridViewCellEventArgs(3, 0)})
+        Assert.Equal("a1背景", objDraw.letDatDrawInfo.Rows(0)("item7"))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub GridLines_EveryGridWidth_CoordinateLinesFollowTheCursorOnScreen()
         Dim frm As Form = Nothing
         Dim objDraw As uctDrawing = D.fobjHost(frm)
@@ -128,6 +150,25 @@ Public Class DrawingToolsTests
     End Sub
 
     <Fact>
+    Public Sub ImageList_TakesDroppedImageFiles()
+        Dim strDrop As String = fstrFolder("red.png", Color.Red)
+        Dim strPath As String = fstrFolder("blue.png", Color.Blue)
+        Dim frm As Form = Nothing
+        Dim objDraw As uctDrawing = D.fobjHost(frm, strPath, strPath)
+        objDraw.letAllowDragDropRegistration = True
+        Dim lsv As ListView = objDraw.Controls.Find("lsvImage", True)(0)
+        ' Windows Forms raises the drop events only on a control that allows dropping.
+        Assert.True(lsv.AllowDrop)
+        GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lsv, _
+            {New DragEventArgs(New DataObject(DataFormats.FileDrop, {strDrop & "red.png"}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Assert.Contains("red.png", objDraw.letImageNames)
+        Assert.Equal(3, lsv.Items.Count)
+        frm.Dispose()
+        Directory.Delete(strDrop, True)
+        Directory.Delete(strPath, True)
+    End Sub
+
+    <Fact>
     Public Sub OutputImages_WritesTheDrawnImageThroughTheDialog()
         Dim frm As Form = Nothing
         Dim objDraw As uctDrawing = D.fobjHost(frm)
@@ -142,7 +183,8 @@ Public Class DrawingToolsTests
                                  Dim frmOut As Form = Application.OpenForms.OfType(Of frmOutputImage).First
                                  CType(ModalCloser.Item(frmOut, "txtFolder"), TextBox).Text = strFolder
                                  CType(ModalCloser.Item(frmOut, "txtFileName"), TextBox).Text = "draw"
-                                 strFile = Path.Combine(strFolder, "draw." & CType(ModalCloser.Item(frmOut, "cmbExtension"), ComboBox).Text)
+                                 CType(ModalCloser.Item(frmOut, "cmbExtension"), ComboBox).Text = "bmp"
+                                 strFile = Path.Combine(strFolder, "draw.bmp")
                                  ' The "open the folder?" box that follows is closed (no).
                                  Using objCloser As New ModalCloser
                                      CType(ModalCloser.Item(frmOut, "btnConfirm"), Button).PerformClick()
@@ -157,6 +199,7 @@ Public Class DrawingToolsTests
         Assert.Contains(lstBoxes, Function(str) str.Contains("描画イメージを出力しました"))
         Assert.True(File.Exists(strFile), strFile)
         Using bmp As New Bitmap(strFile)
+            Assert.Equal(Imaging.ImageFormat.Bmp.Guid, bmp.RawFormat.Guid)
             Assert.Equal(New Size(640, 480), bmp.Size)
             D.sAssertColor("#FF0000", bmp.GetPixel(50, 130))
         End Using

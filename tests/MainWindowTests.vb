@@ -108,6 +108,31 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub OptionStampTopLeft_TakesEffectWhenConfirmed()
+        NewDatabase()
+        sPrepare(False)
+        clsMySettings.letStampLocation = False
+        Using frm As New frmMain, tmr As New Timer With {.Interval = 200}
+            frm.Show()
+            Assert.Equal(CInt(uctDrawing.ENUM_CLICKPOINT.CLICK_CENTER), fobjDrawing(frm).letClickPoint)
+            ' The options dialog: top left, 設定, then Yes in the box that asks.
+            AddHandler tmr.Tick, Sub()
+                                     Dim frmBox As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso Not TypeOf f Is frmOption)
+                                     If Not IsNothing(frmBox) Then
+                                         frmBox.DialogResult = DialogResult.Yes
+                                     ElseIf Application.OpenForms.OfType(Of frmOption).Any Then
+                                         Dim frmOpt As frmOption = Application.OpenForms.OfType(Of frmOption).First
+                                         ModalCloser.Item(frmOpt, "rdoStampLocation1").Checked = True
+                                         frmOpt.BeginInvoke(Sub() ModalCloser.Item(frmOpt, "btnConfirm").PerformClick())
+                                     End If
+                                 End Sub
+            tmr.Start()
+            CType(ModalCloser.Item(frm, "mnuOption"), ToolStripMenuItem).PerformClick()
+            Assert.Equal(CInt(uctDrawing.ENUM_CLICKPOINT.CLICK_TOPLEFT), fobjDrawing(frm).letClickPoint)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReferenceMode_ViewOnlyAndNothingSaved()
         NewDatabase()
         sPrepare(False)

@@ -5,7 +5,7 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 
 need=()
-for pkg in mono-devel libmono-system-windows-forms4.0-cil libgdiplus xvfb xauth fonts-dejavu-core; do
+for pkg in mono-devel libmono-system-windows-forms4.0-cil libgdiplus xvfb xauth fonts-dejavu-core fonts-ipafont-gothic; do
   dpkg -s "$pkg" >/dev/null 2>&1 || need+=("$pkg")
 done
 if [ ${#need[@]} -gt 0 ]; then

@@ -225,7 +225,7 @@ Public Class frmOutputImage
                 strPath = strPath & System.IO.Path.DirectorySeparatorChar
             End If
             strPath = strPath & Me.txtFileName.Text & "." & Me.cmbExtension.Text
-            Call Me.letImage(0).Save(strPath)
+            Call Me.letImage(0).Save(strPath, fobjGet_ImageFormat(Me.cmbExtension.Text))
 
         Else
             '複数のイメージ
@@ -240,7 +240,7 @@ Public Class frmOutputImage
                 ' 999 the counter grows to four digits.
                 strPath = strPath & Me.txtFileName.Text & "_" & inti.ToString("000") & "." & Me.cmbExtension.Text
 
-                DrawImage.Save(strPath)
+                DrawImage.Save(strPath, fobjGet_ImageFormat(Me.cmbExtension.Text))
 
                 inti = inti + 1
             Next
@@ -318,5 +318,18 @@ Public Class frmOutputImage
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' 拡張子の保存形式（bmp、jpg・jpeg、それ以外は png）
+    ''' </summary>
+    Private Function fobjGet_ImageFormat(ByVal strExtension As String) As System.Drawing.Imaging.ImageFormat
+        Select Case strExtension
+            Case "bmp"
+                Return System.Drawing.Imaging.ImageFormat.Bmp
+            Case "jpg", "jpeg"
+                Return System.Drawing.Imaging.ImageFormat.Jpeg
+        End Select
+        Return System.Drawing.Imaging.ImageFormat.Png
+    End Function
 
 End Class

@@ -131,6 +131,7 @@ Partial Public Class uctDrawing
         pnlLayerTable.BringToFront()
         pnlLayerTable.Focus()
         ' m_intCurrentLayer must be a valid row index here.
+        dgvLayerTable.ClearSelection()
         dgvLayerTable.Rows(m_intCurrentLayer).Selected = True
 
     End Sub
@@ -312,12 +313,14 @@ Partial Public Class uctDrawing
     End Sub
 
     Private Sub dgvLayerTable_CellEndEdit(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLayerTable.CellEndEdit
+        dgvLayerTable.ClearSelection()
         dgvLayerTable.Rows(m_intCurrentLayer).Selected = True
         ' Layer table columns: 0 is the layer code, 1 is the visible flag ("1" means visible), 2
         ' is the visibility icon and 3 is the name. The layer button mirrors columns 2 and 3 of
         ' the current row.
         Me.btnLayer.Image = CType(dgvLayerTable.Item(2, m_intCurrentLayer).Value, System.Drawing.Image)
         Me.btnLayer.Text = CType(dgvLayerTable.Item(3, m_intCurrentLayer).Value, String)
+        sSetting_LayerTable()
 
     End Sub
 
@@ -369,6 +372,7 @@ Partial Public Class uctDrawing
         dgvLayerTable.Item(3, m_intCurrentLayer - 1).Value = strName
 
         m_intCurrentLayer = m_intCurrentLayer - 1
+        dgvLayerTable.ClearSelection()
         dgvLayerTable.Rows(m_intCurrentLayer).Selected = True
         sSetting_LayerTable()
         _Change_SelectedImage(letSelectedImageIndex)
@@ -409,6 +413,7 @@ Partial Public Class uctDrawing
         dgvLayerTable.Item(3, m_intCurrentLayer + 1).Value = strName
 
         m_intCurrentLayer = m_intCurrentLayer + 1
+        dgvLayerTable.ClearSelection()
         dgvLayerTable.Rows(m_intCurrentLayer).Selected = True
         sSetting_LayerTable()
         _Change_SelectedImage(letSelectedImageIndex)
@@ -448,6 +453,7 @@ Partial Public Class uctDrawing
 
         ' The new row is appended last and becomes the current layer.
         m_intCurrentLayer = dgvLayerTable.Rows.Count - 1
+        dgvLayerTable.ClearSelection()
         dgvLayerTable.Rows(m_intCurrentLayer).Selected = True
         btnLayer.Image = CType(dgvLayerTable.Item(2, m_intCurrentLayer).Value, System.Drawing.Image)
         btnLayer.Text = CType(dgvLayerTable.Item(3, m_intCurrentLayer).Value, String)
@@ -481,6 +487,7 @@ Partial Public Class uctDrawing
         sSetting_LayerTable()
 
         m_intCurrentLayer = 0
+        dgvLayerTable.ClearSelection()
         dgvLayerTable.Rows(m_intCurrentLayer).Selected = True
         btnLayer.Image = CType(dgvLayerTable.Item(2, m_intCurrentLayer).Value, System.Drawing.Image)
         btnLayer.Text = CType(dgvLayerTable.Item(3, m_intCurrentLayer).Value, String)
@@ -573,6 +580,7 @@ Partial Public Class uctDrawing
 
         ' Removed rows may include the current one, so the current layer resets to row 0.
         m_intCurrentLayer = 0
+        dgvLayerTable.ClearSelection()
         dgvLayerTable.Rows(m_intCurrentLayer).Selected = True
         btnLayer.Image = CType(dgvLayerTable.Item(2, m_intCurrentLayer).Value, System.Drawing.Image)
         btnLayer.Text = CType(dgvLayerTable.Item(3, m_intCurrentLayer).Value, String)
@@ -588,6 +596,7 @@ Partial Public Class uctDrawing
             dgvLayerTable.Item(2, idx).Value = My.Resources.layer_visibleon
             dgvLayerTable.Item(1, idx).Value = "1"
         Next
+        dgvLayerTable.ClearSelection()
         dgvLayerTable.Rows(m_intCurrentLayer).Selected = True
         btnLayer.Image = CType(dgvLayerTable.Item(2, m_intCurrentLayer).Value, System.Drawing.Image)
         btnLayer.Text = CType(dgvLayerTable.Item(3, m_intCurrentLayer).Value, String)

@@ -397,6 +397,7 @@ Partial Class uctDrawing
         '
         'lsvImage
         '
+        Me.lsvImage.AllowDrop = True
         Me.lsvImage.Dock = System.Windows.Forms.DockStyle.Top
         Me.lsvImage.Location = New System.Drawing.Point(0, 207)
         Me.lsvImage.Name = "lsvImage"

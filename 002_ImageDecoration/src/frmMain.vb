@@ -82,6 +82,7 @@ Public Class frmMain
     Private Sub mnuOption_Click(sender As Object, e As System.EventArgs) Handles mnuOption.Click
         Dim frm As New frmOption
         frm.ShowDialog()
+        If frm.letCancel = False Then Call sSet_ClickPoint()
     End Sub
 
     Private Sub mnuVersion_Click(sender As Object, e As System.EventArgs) Handles mnuVersion.Click
@@ -145,13 +146,19 @@ Public Class frmMain
             .letTransparent = 50
             .letSelectedImageIndex = 0
             .letSelectedStampIndex = 0
-            'スタンプの飾り付け位置（True：左上、False：中央）
-            If clsMySettings.letStampLocation = True Then
-                .letClickPoint = uctDrawing.ENUM_CLICKPOINT.CLICK_TOPLEFT
-            Else
-                .letClickPoint = uctDrawing.ENUM_CLICKPOINT.CLICK_CENTER
-            End If
         End With
+        Call sSet_ClickPoint()
+    End Sub
+
+    ''' <summary>
+    ''' スタンプの飾り付け位置（True：左上、False：中央）
+    ''' </summary>
+    Private Sub sSet_ClickPoint()
+        If clsMySettings.letStampLocation = True Then
+            UctDrawing1.letClickPoint = uctDrawing.ENUM_CLICKPOINT.CLICK_TOPLEFT
+        Else
+            UctDrawing1.letClickPoint = uctDrawing.ENUM_CLICKPOINT.CLICK_CENTER
+        End If
     End Sub
 #End Region
 

@@ -5,7 +5,8 @@ Imports D = Tests.DrawingTests
 
 ''' <summary>
 ''' WelleFen.uctDrawing hosted on a shown form: range alignment with undo and clear, layers, grid
-''' and coordinate lines, images and stamps from folders, image output through frmOutputImage.
+''' and coordinate lines, images and stamps from folders or dropped, image output through
+''' frmOutputImage.
 ''' </summary>
 Public Class DrawingToolsTests
 

@@ -4,7 +4,7 @@ Imports uctDrawing = WelleFen.uctDrawing
 
 ''' <summary>
 ''' frmMain, the program's main window: works through frmInfo, saving a work's drawing, the saved
-''' window bounds and reference mode.
+''' window bounds, the stamp anchor option and reference mode.
 ''' </summary>
 Public Class MainWindowTests
 
@@ -112,6 +112,7 @@ Public Class MainWindowTests
         NewDatabase()
         sPrepare(False)
         clsMySettings.letStampLocation = False
+        Dim blnConfirmed As Boolean = False
         Using frm As New frmMain, tmr As New Timer With {.Interval = 200}
             frm.Show()
             Assert.Equal(CInt(uctDrawing.ENUM_CLICKPOINT.CLICK_CENTER), fobjDrawing(frm).letClickPoint)
@@ -120,7 +121,8 @@ Public Class MainWindowTests
                                      Dim frmBox As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso Not TypeOf f Is frmOption)
                                      If Not IsNothing(frmBox) Then
                                          frmBox.DialogResult = DialogResult.Yes
-                                     ElseIf Application.OpenForms.OfType(Of frmOption).Any Then
+                                     ElseIf Not blnConfirmed AndAlso Application.OpenForms.OfType(Of frmOption).Any Then
+                                         blnConfirmed = True
                                          Dim frmOpt As frmOption = Application.OpenForms.OfType(Of frmOption).First
                                          ModalCloser.Item(frmOpt, "rdoStampLocation1").Checked = True
                                          frmOpt.BeginInvoke(Sub() ModalCloser.Item(frmOpt, "btnConfirm").PerformClick())

@@ -50,6 +50,11 @@ Public Class DatabaseTests
         Assert.True(Write("t_record", dtb, Function(o) o._UpdateSQL()))
         Assert.True(Write("t_record", SelectRows("t_record", "code1 = 'Rc'"), Function(o) o._DeleteSQL()))
         Assert.True(New clsAcc()._VACUUM())
+        ' A call that opens its own connection closes it again.
+        Dim objAcc As New clsAcc With {.letSQLTable = "t_record"}
+        Assert.True(objAcc._SelectSQL())
+        Dim cnn As Common.DbConnection = GetType(clsAcc).GetField("m_sqlDBConn", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objAcc)
+        Assert.Equal(ConnectionState.Closed, cnn.State)
 
         dtb = SelectRows("t_record", "", "item6")
         Assert.Equal({"a", "z"}, dtb.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("item6"))))
@@ -70,6 +75,15 @@ Public Class DatabaseTests
         objAcc.letDataTable = dtbA
         Assert.True(objAcc._UpdateSQLTransaction(False))
         Assert.True(objAcc._CommitTransaction(True))
+
+        ' A write that fails (the same key twice) has already undone the transaction; the caller's
+        ' rollback after it returns instead of throwing.
+        Assert.True(objAcc._BeginTransaction())
+        For Each blnWritten As Boolean In {True, False}
+            objAcc.letDataTable = dtbA
+            Assert.Equal(blnWritten, objAcc._InsertSQLTransaction(False))
+        Next
+        objAcc._CommitTransaction(True)
         objAcc._EndSQL()
 
         Assert.Equal(0, SelectRows("t_record").Rows.Count)
@@ -84,6 +98,10 @@ Public Class DatabaseTests
         Assert.True(New clsAcc()._SetOption("LastRecord", "R2"))
         Assert.Equal("R2", New clsAcc()._GetOption("LastRecord"))
         Assert.Equal(1, SelectRows("t_option").Rows.Count)
+
+        ' Without the database the option is not written, and that is the answer.
+        NewDatabase(False)
+        Assert.False(New clsAcc()._SetOption("LastRecord", "R3"))
     End Sub
 
 End Class

@@ -147,6 +147,8 @@ Public Class clsAcc
             clsCom._MsgCri(ex.Message, "")
             bsb_Result = False
         Finally
+            sqlDBCmd.Dispose()
+            If Not IsNothing(sqlDBConn) Then sqlDBConn.Dispose()
             sqlDBConn = Nothing
             sqlDBCmd = Nothing
         End Try
@@ -217,7 +219,7 @@ Public Class clsAcc
         Try
             If IsNothing(sqlDBConn) Then Return False
 
-            If sqlDBConn.State = System.Data.ConnectionState.Closed Then
+            If sqlDBConn.State <> System.Data.ConnectionState.Closed Then
                 sqlDBConn.Close()
             End If
 
@@ -426,14 +428,16 @@ Public Class clsAcc
         Dim bsb_Result As Boolean = True
 
         Try
+            ' A shared write that failed has already rolled the transaction back (its Connection
+            ' is then Nothing), and it is not rolled back again.
             If blnRollBack Then
-                m_objSQLTransaction.Rollback()
+                If Not IsNothing(m_objSQLTransaction.Connection) Then m_objSQLTransaction.Rollback()
             Else
                 m_objSQLTransaction.Commit()
             End If
 
         Catch ex As Exception
-            m_objSQLTransaction.Rollback()
+            If Not IsNothing(m_objSQLTransaction.Connection) Then m_objSQLTransaction.Rollback()
             bsb_Result = False
 
         Finally
@@ -1439,7 +1443,7 @@ Public Class clsAcc
     ''' <summary>
     ''' Runs its selects on this instance, so letSQLTable, letSQLWhere, letDataTable and the other
     ''' settings are left pointing at t_option. Here bsb_Result True means insert mode, and a failed
-    ''' select also falls into insert mode.
+    ''' select also falls into insert mode; when its template cannot be read either, it returns False.
     ''' </summary>
     Private Function fblnSet_OptionValue(ByVal strItemName As String, _
         ByVal strValue As String) As Boolean
@@ -1490,6 +1494,7 @@ Public Class clsAcc
                 End If
 
             End With
+            If IsNothing(datDataTable) Then Return False
 
             datDataTable.Rows.Add()
             ' Rows(0) is the row just added, since the template holds no rows.

@@ -218,7 +218,10 @@ Public Class clsStartup
                 If File.Exists(strDBFile_over) = True Then
                     File.Delete(strDBFile_over)
                 End If
-                clsAcc._MakeDB(strDBFile_over)
+                If clsAcc._MakeDB(strDBFile_over) = False Then
+                    m_strErrorMessage = "データベースの生成に失敗しました。"
+                    Return False
+                End If
             Catch ex As Exception
                 m_strErrorMessage = "データベースの生成に失敗しました。" + vbCrLf + ex.Message
                 Return False

@@ -95,8 +95,11 @@ Public Class DrawTableTests
         Dim pic As PictureBox = ctl.Controls.Find("PictureBox1", True)(0)
         ' The title row of the preview (drawn from 10,10) takes the title colour while the box is on.
         Assert.Equal(Color.Red.ToArgb, CType(pic.Image, Bitmap).GetPixel(14, 14).ToArgb)
+        Dim imgOld As Image = pic.Image
         CType(ctl.Controls.Find("ckbTitleColor", True)(0), CheckBox).Checked = False
         Assert.Equal(Color.Blue.ToArgb, CType(pic.Image, Bitmap).GetPixel(14, 14).ToArgb)
+        ' The screen-sized canvas of the preview before is released.
+        Assert.Throws(Of ArgumentException)(Function() imgOld.Width)
         frm.Close()
     End Sub
 

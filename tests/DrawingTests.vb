@@ -161,6 +161,23 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
+    Public Sub UndoOfARangeCopy_RemovesItsCopiesOnOtherLayersAfterIt()
+        Dim frm As Form = Nothing
+        Dim objDraw As uctDrawing = fobjHost(frm)
+        ' A range copy (number 1) on layer "a", and a copy numbered 1 on layer "b" that comes after
+        ' it, as a copy made after the drawing was read back does.
+        fdrwAdd(objDraw, DT.DRAW_RANGE_COPY, 40, 40, 500, 300)("code03") = "1"
+        Dim drwCopy As DataRow = fdrwAdd(objDraw, DT.DRAW_SQUARE_FRAME, 50, 100, 100, 60)
+        drwCopy("code02") = "b"
+        drwCopy("code04") = "1"
+        objDraw.letDatDraw.AcceptChanges()
+
+        objDraw._Click_Undo(False)
+        Assert.Equal(0, objDraw.letDatDraw.Rows.Count)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub LayerHidden_LeavesItsItemsUndrawn()
         Dim frm As Form = Nothing
         Dim objDraw As uctDrawing = fobjHost(frm)
@@ -225,6 +242,18 @@ Public Class DrawingTests
         Assert.True(frm.Visible)
         frm.Close()
         Assert.True(frm.IsDisposed)
+
+        ' With no image there is nothing to show or save, and the form loads (Mono hands an error
+        ' in Load to ThreadException).
+        Dim strError As String = ""
+        Dim hnd As Threading.ThreadExceptionEventHandler = Sub(sender, e) strError = e.Exception.Message
+        AddHandler Application.ThreadException, hnd
+        frm = New frmOutputImage With {.letImage = {}, .letExtension = {"*.png"}}
+        frm.Show()
+        RemoveHandler Application.ThreadException, hnd
+        Assert.Equal("", strError)
+        Assert.False(CType(ModalCloser.Item(frm, "btnConfirm"), Button).Enabled)
+        frm.Close()
     End Sub
 
 End Class

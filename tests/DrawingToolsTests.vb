@@ -49,6 +49,26 @@ Public Class DrawingToolsTests
         frm.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub RangeAlign_LeavesTheItemsOfARangeDeleteHiddenAndOutOfTheEdge()
+        Dim frm As Form = Nothing
+        Dim objDraw As uctDrawing = D.fobjHost(frm)
+        Dim pic As Control = objDraw.Controls.Find("PictureBox1", True)(0)
+        Dim drwA As DataRow = D.fdrwAdd(objDraw, DT.DRAW_SQUARE_FRAME, 50, 100, 100, 60)
+        Dim drwHidden As DataRow = D.fdrwAdd(objDraw, DT.DRAW_SQUARE_FRAME, 45, 80, 100, 60)
+        drwHidden("item1") = 1
+        objDraw._Click_Default()
+        For Each blnHorizontal As Boolean In {True, False}
+            D.sMouse(pic, "MouseDown", 40, 40)
+            D.sMouse(pic, "MouseMove", 500, 300)
+            D.sMouse(pic, "MouseUp", 500, 300)
+            If blnHorizontal Then objDraw._Click_HolizontalInLineRange() Else objDraw._Click_VerticalInLineRange()
+        Next
+        Assert.Equal({"50", "100"}, {drwA("item7"), drwA("item8")})
+        Assert.Equal({"1", "45", "80"}, {CStr(drwHidden("item1")), drwHidden("item7"), drwHidden("item8")})
+        frm.Dispose()
+    End Sub
+
     Private Shared Sub sAssertRed(ByVal objDraw As uctDrawing, ByVal intX As Integer, ByVal intY As Integer, ByVal blnRed As Boolean)
         D.sAssertColor(If(blnRed, "#FF0000", "#FFFFFF"), D.fbmpCanvas(objDraw).GetPixel(intX, intY))
     End Sub
@@ -164,8 +184,47 @@ Public Class DrawingToolsTests
             {New DragEventArgs(New DataObject(DataFormats.FileDrop, {strDrop & "red.png"}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
         Assert.Contains("red.png", objDraw.letImageNames)
         Assert.Equal(3, lsv.Items.Count)
+
+        ' A file whose name is already in the folder is kept as it is, on both lists.
+        For Each lsvDrop As ListView In {lsv, objDraw.Controls.Find("lsvStamp", True)(0), lsv}
+            GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lsvDrop, _
+                {New DragEventArgs(New DataObject(DataFormats.FileDrop, {strDrop & "red.png"}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Next
+        Assert.Equal(3, lsv.Items.Count)
+        Assert.Contains("red.png", objDraw.letStampNames)
         frm.Dispose()
         Directory.Delete(strDrop, True)
+        Directory.Delete(strPath, True)
+    End Sub
+
+    Private Shared Iterator Function fctlAll(ByVal ctl As Control) As IEnumerable(Of Control)
+        For Each ctlChild As Control In ctl.Controls
+            Yield ctlChild
+            For Each ctlGrandChild As Control In fctlAll(ctlChild)
+                Yield ctlGrandChild
+            Next
+        Next
+    End Function
+
+    <Fact>
+    Public Sub LoadStamps_ThroughTheDialog_KeepsAFileWhoseNameIsThere()
+        Dim strPath As String = fstrFolder("blue.png", Color.Blue)
+        Dim frm As Form = Nothing
+        Dim objDraw As uctDrawing = D.fobjHost(frm, strPath, strPath)
+        Dim tmr As New Timer With {.Interval = 300}
+        AddHandler tmr.Tick, Sub()
+                                 Dim frmDialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                                 If frmDialog Is Nothing Then Return
+                                 tmr.Stop()
+                                 ' The file dialog's name box and its Open button.
+                                 fctlAll(frmDialog).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strPath & "blue.png"
+                                 fctlAll(frmDialog).OfType(Of Button).First(Function(b) b.Text.Contains("Open")).PerformClick()
+                             End Sub
+        tmr.Start()
+        CType(ModalCloser.Item(objDraw, "mnuS2LoadStamps"), ToolStripItem).PerformClick()
+        tmr.Dispose()
+        Assert.Equal({uctDrawing.DEFAULT_FIXED_STAMPNAME, "blue.png"}, objDraw.letStampNames)
+        frm.Dispose()
         Directory.Delete(strPath, True)
     End Sub
 

@@ -138,6 +138,11 @@ Public Class clsCom
         ' Example: a measured height of 13.6 with NUM_ADJUSTMENT_HEIGHT 4 returns 17.6.
         sngDrawHeight = objDrawSize.Height + intAdjusHeight
 
+        objGraphics.Dispose()
+        objBrush.Dispose()
+        objStrFormat.Dispose()
+        objPictureBox.Dispose()
+
         Return sngDrawHeight
 
     End Function
@@ -165,8 +170,15 @@ Public Class clsCom
             Exit Sub
         End If
 
-        ' Display strings are written into this copy; datData itself is never changed.
-        datRes = datData.Copy()
+        ' Display strings are written into this copy, whose columns all hold text; datData itself
+        ' is never changed.
+        datRes = datData.Clone()
+        For Each objColumn As DataColumn In datRes.Columns
+            objColumn.DataType = GetType(String)
+        Next
+        For Each objRow As DataRow In datData.Rows
+            datRes.ImportRow(objRow)
+        Next
 
         Dim objPictureBox As New PictureBox
         Dim objCheck As Object = Nothing
@@ -208,10 +220,8 @@ Public Class clsCom
                         strVal = _GetFormattedDate(CType(objCheck, Date), strDateFormat)
 
                     Case Else
-                        ' Every value that is neither String nor Date goes through Integer.Parse.
-                        ' A fractional, out-of-range or Boolean value makes it throw, and the
-                        ' whole call fails.
-                        strVal = CStr(Integer.Parse(CStr(objCheck)))
+                        ' Every value that is neither String nor Date is shown as its text.
+                        strVal = CStr(objCheck)
 
                 End Select
 
@@ -231,6 +241,8 @@ Public Class clsCom
             sngWidth(intColLoop) = sngMaxWidth2
 
         Next intColLoop
+
+        objPictureBox.Dispose()
 
     End Sub
 
@@ -276,6 +288,8 @@ Public Class clsCom
 
         Next intRowLoop
 
+        objPictureBox.Dispose()
+
     End Sub
 
     ''' <summary>
@@ -299,6 +313,7 @@ Public Class clsCom
         If Not fblnGet_DrawSizeWidth(objPictureBox, objFont, sdcColorFore, strRes, sngWidth, sngWidth, blnContinue) Then
             strRes = ""
         End If
+        objPictureBox.Dispose()
 
         Return strRes
 
@@ -353,13 +368,14 @@ Public Class clsCom
                     ' strText2 still holds the longest prefix that fit.
                     If sngDraw > sngMaxWidth Then
 
-                        If blnContinue Then
+                        If blnContinue AndAlso strText2.Length > 0 Then
 
                             ' A last kept character of 1 byte in Shift_JIS drops two characters; a
                             ' 2-byte one drops one. This makes room for "..": "ABCD" fitting
-                            ' becomes "AB..", "あいう" fitting becomes "あい..".
+                            ' becomes "AB..", "あいう" fitting becomes "あい..". A single fitting
+                            ' half-width character stays as it is, with no marker.
                             If _GetLenB(strText2.Substring(strText2.Length - 1, 1)) = 1 Then
-                                strText2 = strText2.Substring(0, strText2.Length - 2) + ".."
+                                If strText2.Length > 1 Then strText2 = strText2.Substring(0, strText2.Length - 2) + ".."
                             Else
                                 strText2 = strText2.Substring(0, strText2.Length - 1) + ".."
                             End If
@@ -367,8 +383,8 @@ Public Class clsCom
                             Exit For
 
                         Else
-                            ' Without blnContinue the text is cut at the longest fitting prefix
-                            ' with no marker.
+                            ' Without blnContinue, or when nothing fits, the text is cut at the
+                            ' longest fitting prefix with no marker.
                             Exit For
                         End If
                     End If
@@ -386,6 +402,10 @@ Public Class clsCom
             End If
 
         End If
+
+        objGraphics.Dispose()
+        objBrush.Dispose()
+        objStrFormat.Dispose()
 
         Return (Not sngWidth = 0)
 
@@ -473,25 +493,25 @@ Public Class clsCom
 
                     If strElement.IndexOf("Y") > -1 Then
                         strWork += dteDate.Year.ToString()
-                    End If
 
-                    ' Separators are appended whether or not the year or month was included.
-                    Select Case intDateFmt
-                        Case gENUM_DATE_FORMAT2.DATE_SPRIT1     'スラッシュの場合
-                            strWork += "/"
-                        Case gENUM_DATE_FORMAT2.DATE_SPRIT2     'ハイフンの場合
-                            strWork += "-"
-                    End Select
+                        ' A separator follows the year or the month only when it is included.
+                        Select Case intDateFmt
+                            Case gENUM_DATE_FORMAT2.DATE_SPRIT1     'スラッシュの場合
+                                strWork += "/"
+                            Case gENUM_DATE_FORMAT2.DATE_SPRIT2     'ハイフンの場合
+                                strWork += "-"
+                        End Select
+                    End If
 
                     If strElement.IndexOf("M") > -1 Then
                         strWork += dteDate.Month.ToString()
+                        Select Case intDateFmt
+                            Case gENUM_DATE_FORMAT2.DATE_SPRIT1     'スラッシュの場合
+                                strWork += "/"
+                            Case gENUM_DATE_FORMAT2.DATE_SPRIT2     'ハイフンの場合
+                                strWork += "-"
+                        End Select
                     End If
-                    Select Case intDateFmt
-                        Case gENUM_DATE_FORMAT2.DATE_SPRIT1     'スラッシュの場合
-                            strWork += "/"
-                        Case gENUM_DATE_FORMAT2.DATE_SPRIT2     'ハイフンの場合
-                            strWork += "-"
-                    End Select
                     If strElement.IndexOf("D") > -1 Then
                         strWork += dteDate.Day.ToString() + " "
                     End If

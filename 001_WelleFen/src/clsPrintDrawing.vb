@@ -85,6 +85,8 @@ Public Class clsPrintDrawing
 
         ' リソース解放
         objGraphics.Dispose()
+        objSolidBrush.Dispose()
+        objStringFormat.Dispose()
         objPictureBox.Dispose()
 
         Return sngRetVal
@@ -130,9 +132,15 @@ Public Class clsPrintDrawing
 
         If IsNothing(datData) Then Exit Sub
 
-        ' Shortened cell text is written into this copy, so the caller's table keeps its original
-        ' values.
-        datRes = datData.Copy
+        ' Shortened cell text is written into this copy, whose columns all hold text, so the
+        ' caller's table keeps its original values.
+        datRes = datData.Clone
+        For Each objColumn As DataColumn In datRes.Columns
+            objColumn.DataType = GetType(String)
+        Next
+        For Each objRow As DataRow In datData.Rows
+            datRes.ImportRow(objRow)
+        Next
 
         ' コントロール
         objPictureBox = New PictureBox
@@ -333,8 +341,8 @@ Public Class clsPrintDrawing
     ''' <summary>
     ''' Core measurement. It writes the width of strText plus NUM_ADJUSTMENT_HEIGHT into sngWidth.
     ''' When sngMaxWidth is positive and that width is larger, it shortens strText in place and
-    ''' reports sngMaxWidth as the width. The caller owns objPictureBox; only the Graphics created
-    ''' here is disposed here.
+    ''' reports sngMaxWidth as the width. The caller owns objPictureBox; the Graphics, brush and
+    ''' string format created here are disposed here.
     ''' </summary>
     Private Shared Function fblnGet_DrawSizeWidth(ByVal objPictureBox As PictureBox, _
                                     ByVal objFont As Font, _
@@ -421,6 +429,8 @@ Public Class clsPrintDrawing
         End If
 
         objGraphics.Dispose()
+        objSolidBrush.Dispose()
+        objStringFormat.Dispose()
 
         If sngWidth = 0.0 Then
             Return False

@@ -161,9 +161,9 @@ Public Class frmOutputImage
         'SizeModeの設定
         If Not IsNothing(Me.PictureBox1.Image) Then
             Dim ObjImage = Me.PictureBox1.Image
-            ' If the image is smaller than the box in either height or width, AutoSize shows it at
+            ' If the image is smaller than the box in both height and width, AutoSize shows it at
             ' its natural size and resizes the box to it. Otherwise Zoom scales it down to fit.
-            If Me.PictureBox1.Height > ObjImage.Height Or Me.PictureBox1.Width > ObjImage.Width Then
+            If Me.PictureBox1.Height > ObjImage.Height And Me.PictureBox1.Width > ObjImage.Width Then
                 Me.PictureBox1.SizeMode = PictureBoxSizeMode.AutoSize
             Else
                 Me.PictureBox1.SizeMode = PictureBoxSizeMode.Zoom
@@ -185,7 +185,7 @@ Public Class frmOutputImage
         'SizeModeの設定
         If Not IsNothing(Me.PictureBox1.Image) Then
             Dim ObjImage = Me.PictureBox1.Image
-            If Me.PictureBox1.Height > ObjImage.Height Or Me.PictureBox1.Width > ObjImage.Width Then
+            If Me.PictureBox1.Height > ObjImage.Height And Me.PictureBox1.Width > ObjImage.Width Then
                 Me.PictureBox1.SizeMode = PictureBoxSizeMode.AutoSize
             Else
                 Me.PictureBox1.SizeMode = PictureBoxSizeMode.Zoom
@@ -305,12 +305,12 @@ Public Class frmOutputImage
                 Me.btnNext.Enabled = True
             End If
             'イメージの設定
-            Me.PictureBox1.Image = Me.letImage(Me.m_intCurrentImage)
+            If Me.letImage.Count > 0 Then Me.PictureBox1.Image = Me.letImage(Me.m_intCurrentImage)
         End If
 
         If Not IsNothing(Me.PictureBox1.Image) Then
             Dim ObjImage = Me.PictureBox1.Image
-            If Me.PictureBox1.Height > ObjImage.Height Or Me.PictureBox1.Width > ObjImage.Width Then
+            If Me.PictureBox1.Height > ObjImage.Height And Me.PictureBox1.Width > ObjImage.Width Then
                 Me.PictureBox1.SizeMode = PictureBoxSizeMode.AutoSize
             Else
                 Me.PictureBox1.SizeMode = PictureBoxSizeMode.Zoom

@@ -519,6 +519,8 @@ Public Class uctDrawTexts
 
             End With
 
+            ' The canvas of the preview before is released first.
+            If Not IsNothing(PictureBox1.Image) Then PictureBox1.Image.Dispose()
             PictureBox1.Image = Nothing
             ' The canvas is the size of the primary screen, so anything drawn beyond it is
             ' clipped. The box is then shrunk to the drawn size. Drawing starts at 10,10, and the
@@ -539,6 +541,7 @@ Public Class uctDrawTexts
             PictureBox1.Width = szSize.Width + 20
             PictureBox1.Height = szSize.Height + 20
             g.Dispose()
+            gUse.Dispose()
         End If
 
 
@@ -572,13 +575,15 @@ Public Class uctDrawTexts
         Dim intLineCounter As Integer = -1
         ' Lines are split only on CRLF. A bare LF stays inside one line.
         Dim aryLine() As String = Split(strText, Chr(13) & Chr(10))
+        Dim objBrush As New SolidBrush(sdcForeColor)
         For Each strLine In aryLine
             intLineCounter += 1
-            g.DrawString(strLine, objFont, New SolidBrush(sdcForeColor), intX, intYY)
+            g.DrawString(strLine, objFont, objBrush, intX, intYY)
             ' Each line advances by the measured height plus m_intLinesSpace. With a height of 12,
             ' lines start at y+1, y+17 and y+33.
             intYY += dblHeight + m_intLinesSpace
         Next
+        objBrush.Dispose()
 
     End Sub
 

@@ -194,7 +194,7 @@ Partial Public Class uctDrawing
     Dim clcGroups As Collection
     Dim arrImages_Sub() As System.Drawing.Image
     ' letSelectedImageIndex is reused as the render target in the loop below and set back from
-    ' this copy before a normal return.
+    ' this copy before every return after the loop starts.
     Dim intSelectedImageIndex_Bkup As Integer = letSelectedImageIndex
 
     arrImages_Sub  = Nothing
@@ -230,6 +230,7 @@ Partial Public Class uctDrawing
       End If
     Catch ex As Exception
       clsCom._MsgWrn("イメージの生成に失敗しました。",ex.Message)
+      pic.Dispose()
       Return Nothing
     End Try
 
@@ -249,8 +250,12 @@ Partial Public Class uctDrawing
 
         If (fblnReImage_PictureBox(pic, letSelectedImageIndex)) Then
           ' A failed replay of the drawing rows aborts the whole export with Nothing, not a
-          ' partial array.
-          If ( Not fblnRead_DrawDat(pic)) Then Return Nothing
+          ' partial array; the selected image is restored first.
+          If ( Not fblnRead_DrawDat(pic)) Then
+            pic.Dispose()
+            Me.letSelectedImageIndex  = intSelectedImageIndex_Bkup
+            Return Nothing
+          End If
 
           If (IsNothing(arrImages_Sub)) Then
             ReDim arrImages_Sub(0)
@@ -261,6 +266,8 @@ Partial Public Class uctDrawing
           End If
           arrImages_Sub(arrImages_Sub.Count() - 1)  = pic.Image()
         Else
+          pic.Dispose()
+          Me.letSelectedImageIndex  = intSelectedImageIndex_Bkup
           Return Nothing
         End If
 

@@ -258,11 +258,16 @@ Partial Public Class uctDrawing
                 ' The coordinate label sits 1 px right of and 13 px above the pointer.
                 g.DrawString("(" & e.X & "," & e.Y & ")", font, Brushes.Gray, e.X + 1, e.Y - 13)
                 g.Dispose()
+                pen.Dispose()
+                font.Dispose()
             End If
 
             Select Case e.Button
                 Case MouseButtons.Left
                     '描画
+                    ' The end point follows the pointer before the preview is drawn, so the preview
+                    ' and the shape stored at MouseUp end where the pointer is.
+                    m_meaPosEnd = e
                     g = PictureBox1.CreateGraphics()
                     g.SmoothingMode = SmoothingMode.AntiAlias
 
@@ -386,10 +391,6 @@ Partial Public Class uctDrawing
                             ppt.DashStyle = Drawing2D.DashStyle.Dash
                             g.DrawRectangle(ppt, m_meaPosStart.X, m_meaPosStart.Y, m_meaPosEnd.X - m_meaPosStart.X, m_meaPosEnd.Y - m_meaPosStart.Y)
                     End Select
-                    ' The end point is updated only after the preview is drawn, so each preview
-                    ' uses the position from the previous move event. The stored shape at MouseUp
-                    ' also ends at the last move position, not at the release point.
-                    m_meaPosEnd = e
                     g.Dispose()
                     ' Exiting here means the selection redraw below runs only when no left drag is
                     ' in progress.
@@ -404,6 +405,8 @@ Partial Public Class uctDrawing
                 pen2.DashStyle = Drawing2D.DashStyle.Dash
                 Dim g2 As System.Drawing.Graphics = PictureBox1.CreateGraphics()
                 g2.DrawRectangle(pen2, m_meaPosStart.X, m_meaPosStart.Y, m_meaPosEnd.X - m_meaPosStart.X, m_meaPosEnd.Y - m_meaPosStart.Y)
+                g2.Dispose()
+                pen2.Dispose()
             End If
 
 
@@ -468,6 +471,8 @@ Partial Public Class uctDrawing
                 g.DrawLine(pen, e.Location.X, PictureBox1.Location.Y, e.Location.X, e.Location.Y + PictureBox1.Height)
 
                 g.DrawString("(" & e.X & "," & e.Y & ")", font, Brushes.Gray, e.X + 1, e.Y - 13)
+                pen.Dispose()
+                font.Dispose()
             End If
             g.Dispose()
 
@@ -671,6 +676,8 @@ Partial Public Class uctDrawing
                                 pen.DashStyle = DashStyle.Dash
                                 Dim g2 As System.Drawing.Graphics = PictureBox1.CreateGraphics()
                                 g2.DrawRectangle(pen, m_meaPosStart.X, m_meaPosStart.Y, m_meaPosEnd.X - m_meaPosStart.X, m_meaPosEnd.Y - m_meaPosStart.Y)
+                                g2.Dispose()
+                                pen.Dispose()
                                 ' The jump skips the clearing of the start and end positions
                                 ' below. The selection rectangle therefore keeps its corners for
                                 ' the range copy and for the redraw in MouseMove.

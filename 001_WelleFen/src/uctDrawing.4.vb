@@ -49,6 +49,7 @@ Partial Public Class uctDrawing
         ' The swatch rectangle must match the one drawn in TrackBar1_Scroll.
         g.FillRectangle(s, 140, 17, 30, 8)
         g.Dispose()
+        s.Dispose()
         TrackBar1.Focus()
 
     End Sub
@@ -174,6 +175,7 @@ Partial Public Class uctDrawing
         Dim s As SolidBrush = New SolidBrush(Color.FromArgb(nTransparent, Color.Black))
         g.FillRectangle(s, 140, 17, 30, 8)
         g.Dispose()
+        s.Dispose()
         Me.btnTransparent.Text = FORMAT_TRANSPARENT & CType(nPerc, String) & "%"
         Me.letTransparent = nTransparent
 
@@ -206,8 +208,10 @@ Partial Public Class uctDrawing
                 If fblnCheck_ValidFile(strFilePath) = True Then
                     fileInfo = New System.IO.FileInfo(strFilePath)
                     ' letImagePath must end with a path separator, because the file name is
-                    ' appended directly.
-                    System.IO.File.Copy(CType(strFilePath, String), letImagePath & fileInfo.Name)
+                    ' appended directly. A file whose name is already there is kept as it is.
+                    If System.IO.File.Exists(letImagePath & fileInfo.Name) = False Then
+                        System.IO.File.Copy(CType(strFilePath, String), letImagePath & fileInfo.Name)
+                    End If
                     nCount = nCount + 1
                 End If
             End If
@@ -259,8 +263,10 @@ Partial Public Class uctDrawing
                 If fblnCheck_ValidFile(strFilePath) = True Then
                     fileInfo = New System.IO.FileInfo(strFilePath)
                     ' letStampPath must end with a path separator, because the file name is
-                    ' appended directly.
-                    System.IO.File.Copy(CType(strFilePath, String), letStampPath & fileInfo.Name)
+                    ' appended directly. A file whose name is already there is kept as it is.
+                    If System.IO.File.Exists(letStampPath & fileInfo.Name) = False Then
+                        System.IO.File.Copy(CType(strFilePath, String), letStampPath & fileInfo.Name)
+                    End If
                     nCount = nCount + 1
                 End If
             End If
@@ -715,7 +721,9 @@ Partial Public Class uctDrawing
             If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 For Each strOpenFileName In .FileNames
                     Dim fileInfo As New System.IO.FileInfo(strOpenFileName)
-                    System.IO.File.Copy(strOpenFileName, letStampPath & fileInfo.Name)
+                    If System.IO.File.Exists(letStampPath & fileInfo.Name) = False Then
+                        System.IO.File.Copy(strOpenFileName, letStampPath & fileInfo.Name)
+                    End If
                 Next
             Else
                 ' The dialog is disposed on cancel too, before the early return.

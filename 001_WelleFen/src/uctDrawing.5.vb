@@ -51,7 +51,11 @@ Partial Public Class uctDrawing
             ' exported.
             .letBaseExtension = Me._GetImageExtension(Me.letImagePath, Me.letImageNames(Me.letSelectedImageIndex))
             .ShowDialog()
+            .Dispose()
         End With
+        For Each imgDrawn As Image In imgImage
+            imgDrawn.Dispose()
+        Next
 
     End Sub
 
@@ -453,7 +457,9 @@ Partial Public Class uctDrawing
             ' Only images larger than SIZE_IMAGELIST in either direction are shrunk. Smaller ones
             ' are added as they are.
             If imgImage.Width > SIZE_IMAGELIST.Width Or imgImage.Height > SIZE_IMAGELIST.Height Then
-                imgImage = fimgReSize_Image(imgImage, SIZE_IMAGELIST.Width, SIZE_IMAGELIST.Height)
+                Dim imgFull As Image = imgImage
+                imgImage = fimgReSize_Image(imgFull, SIZE_IMAGELIST.Width, SIZE_IMAGELIST.Height)
+                imgFull.Dispose()
             End If
             m_imgImageList.Images.Add(imgImage)
             ' The image list index, ListView item index and letImageNames index stay equal.
@@ -532,7 +538,9 @@ Partial Public Class uctDrawing
             'サムネイル表示する場合は、下記の設定を行う
             imgImage = _GetImage(Me.letStampPath, Newfile)
             If imgImage.Width > SIZE_IMAGELIST.Width Or imgImage.Height > SIZE_IMAGELIST.Height Then
-                imgImage = fimgReSize_Image(imgImage, SIZE_IMAGELIST.Width, SIZE_IMAGELIST.Height)
+                Dim imgFull As Image = imgImage
+                imgImage = fimgReSize_Image(imgFull, SIZE_IMAGELIST.Width, SIZE_IMAGELIST.Height)
+                imgFull.Dispose()
             End If
             m_imgStampList.Images.Add(imgImage)
             ' The stamp ListView, m_imgStampList and letStampNames share one index, as
@@ -566,7 +574,7 @@ Partial Public Class uctDrawing
         Dim g As Graphics = Graphics.FromImage(bmp)
 
         '背景を白で塗りつぶす
-        g.FillRectangle(New SolidBrush(Color.White), _
+        g.FillRectangle(Brushes.White, _
                         0, 0, intWidth, intHeight)
 
         ' Example: a 200x100 image into 64x48 gives wscale 0.32 and hscale 0.48. Scale 0.32 yields
@@ -620,8 +628,9 @@ Partial Public Class uctDrawing
                                       Optional ByVal g2 As System.Drawing.Graphics = Nothing) As Object
         ' objPictureBox.Image must be set and must not use an indexed pixel format, or
         ' Graphics.FromImage throws.
-        Dim g As System.Drawing.Graphics = Graphics.FromImage(objPictureBox.Image)
-        Return fblnDraw_Object_Sub(g, enmCurDraw, datStructure, blnReDraw, g2)
+        Using g As System.Drawing.Graphics = Graphics.FromImage(objPictureBox.Image)
+            Return fblnDraw_Object_Sub(g, enmCurDraw, datStructure, blnReDraw, g2)
+        End Using
     End Function
 
     '******************************************************************************

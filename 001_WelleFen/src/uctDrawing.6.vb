@@ -173,6 +173,9 @@ Partial Public Class uctDrawing
                         End Select
                     Next
             End Select
+            ' The linked rows deleted above are committed first, so the search below reads only
+            ' live rows.
+            .AcceptChanges()
             RaiseEvent Event_DrawSomething(True)
             'レイヤーNo・描画モード・画像名もクリア
             idxTart = -1
@@ -196,7 +199,7 @@ Partial Public Class uctDrawing
             If idxTart > -1 Then
                 .Rows(idxTart).Delete()
             End If
-            ' AcceptChanges commits the deletions before the redraw reads the table.
+            ' AcceptChanges commits this deletion before the redraw reads the table.
             .AcceptChanges()
         End With
 
@@ -260,6 +263,7 @@ Partial Public Class uctDrawing
             blnRet = False
         End Try
         If blnRet = False Then Return False
+        grpCur.Dispose()
 
         '前の描画を消す 'ピクチャーの再設定
         _SetPictureBox(objPictureBox, imgCur)
@@ -308,15 +312,18 @@ Partial Public Class uctDrawing
 
             Dim j As Integer
             For j = letGridWidth To PictureBox1.Image.Height Step letGridWidth
-                'この線はグリッド幅ずつ縦に進み、クライアント領域の幅の長さの線（grid行）を引く
-                grp.DrawLine(penGrid, CInt(0), CInt(j), CInt(PictureBox1.Width), CInt(j))
+                'この線はグリッド幅ずつ縦に進み、画像の幅の長さの線（grid行）を引く
+                grp.DrawLine(penGrid, CInt(0), CInt(j), CInt(PictureBox1.Image.Width), CInt(j))
             Next
 
             Dim i As Integer
             For i = letGridWidth To PictureBox1.Image.Width Step letGridWidth
-                'この線はiはグリッド幅ずつ横に進み、クライアント領域の高さの長さの線（grid列）を引く
-                grp.DrawLine(penGrid, CInt(i), CInt(0), CInt(i), CInt(PictureBox1.Height))
+                'この線はiはグリッド幅ずつ横に進み、画像の高さの長さの線（grid列）を引く
+                grp.DrawLine(penGrid, CInt(i), CInt(0), CInt(i), CInt(PictureBox1.Image.Height))
             Next
+            grp.Dispose()
+            penGrid.Dispose()
+            fntGrid.Dispose()
         End If
 
         '/////////////////
@@ -402,6 +409,8 @@ Partial Public Class uctDrawing
                 Next
             Next
         Next
+        grpCurActv.Dispose()
+        grpCur_NotImage.Dispose()
 
         Return blnRet
     End Function

@@ -119,7 +119,8 @@ Partial Public Class uctDrawing
                 ' 選択された範囲のx,yの最小値を求める
                 Dim blnMove As Boolean = False
                 ' 30000 is only the starting minimum. If no row lies inside the selection, it is
-                ' never applied, because the second loop matches no row either.
+                ' never applied, because the second loop matches no row either. As in the copy,
+                ' only live rows (item1 = 0) count, so rows hidden by a range delete stay hidden.
                 Dim lngTmpX As Integer = 30000
                 Dim lngTmpY As Integer = 30000
                 Dim lngCount As Integer = letDatDraw.Rows.Count - 1
@@ -131,7 +132,8 @@ Partial Public Class uctDrawing
                     lngY = CInt(letDatDraw.Rows(i).Item("item8"))
 
                     If (m_meaPosStart.X < lngX And lngX < m_meaPosEnd.X) _
-                    AndAlso (m_meaPosStart.Y < lngY And lngY < m_meaPosEnd.Y) Then
+                    AndAlso (m_meaPosStart.Y < lngY And lngY < m_meaPosEnd.Y) _
+                    AndAlso letDatDraw.Rows(i).Item("item1") = 0 Then
                         If lngTmpX > letDatDraw.Rows(i).Item("item7") Then
                             lngTmpX = CInt(letDatDraw.Rows(i).Item("item7"))
                         End If
@@ -146,7 +148,8 @@ Partial Public Class uctDrawing
                     lngY = CInt(letDatDraw.Rows(i).Item("item8"))
 
                     If (m_meaPosStart.X < lngX And lngX < m_meaPosEnd.X) _
-                    AndAlso (m_meaPosStart.Y < lngY And lngY < m_meaPosEnd.Y) Then
+                    AndAlso (m_meaPosStart.Y < lngY And lngY < m_meaPosEnd.Y) _
+                    AndAlso letDatDraw.Rows(i).Item("item1") = 0 Then
 
                         letDatDraw.Rows(i).Item("item1") = 0
                         ' code06 links each aligned row to the action row with the same number in
@@ -242,7 +245,8 @@ Partial Public Class uctDrawing
                     lngY = CInt(letDatDraw.Rows(i).Item("item8"))
 
                     If (m_meaPosStart.X < lngX And lngX < m_meaPosEnd.X) _
-                    AndAlso (m_meaPosStart.Y < lngY And lngY < m_meaPosEnd.Y) Then
+                    AndAlso (m_meaPosStart.Y < lngY And lngY < m_meaPosEnd.Y) _
+                    AndAlso letDatDraw.Rows(i).Item("item1") = 0 Then
                         If lngTmpX > letDatDraw.Rows(i).Item("item7") Then
                             lngTmpX = CInt(letDatDraw.Rows(i).Item("item7"))
                         End If
@@ -257,7 +261,8 @@ Partial Public Class uctDrawing
                     lngY = CInt(letDatDraw.Rows(i).Item("item8"))
 
                     If (m_meaPosStart.X < lngX And lngX < m_meaPosEnd.X) _
-                    AndAlso (m_meaPosStart.Y < lngY And lngY < m_meaPosEnd.Y) Then
+                    AndAlso (m_meaPosStart.Y < lngY And lngY < m_meaPosEnd.Y) _
+                    AndAlso letDatDraw.Rows(i).Item("item1") = 0 Then
 
                         letDatDraw.Rows(i).Item("item1") = 0
                         ' code07 links each aligned row to the action row with the same number in

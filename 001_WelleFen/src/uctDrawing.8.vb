@@ -230,7 +230,7 @@ Partial Public Class uctDrawing
                 btnLine.BackColor = sclButton_SelectImage
                 objImage = btnLine.Image
             Case ENUM_DRAWINGTYPE.DRAW_RANGE_COPY
-                strMsg = "指定された色と幅で矢印を描画します。開始位置から終了位置までドラッグしてください。(終点に矢を描画)"
+                strMsg = "選択した範囲の描画をコピーします。コピー先をクリックしてください。"
                 btnDefault.BackColor = sclButton_SelectImage
                 objImage = btnCopy.Image
             ' These range and select modes leave strMsg empty, which clears the status hint.

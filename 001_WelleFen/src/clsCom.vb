@@ -123,7 +123,7 @@ Public Class clsCom
         Dim objStrFormat As New System.Drawing.StringFormat
         Dim objPictureBox As New PictureBox
         Dim objDrawSize As SizeF                '描画サイズ
-        Dim intAdjusHeight As Integer = NUM_ADJUSTMENT_HEIGHT
+        Dim intAdjustmentHeight As Integer = NUM_ADJUSTMENT_HEIGHT
 
         sngDrawHeight = 0
 
@@ -136,7 +136,7 @@ Public Class clsCom
         ' 文字列の描画幅を取得する        
         objDrawSize = objGraphics.MeasureString(strSample, objFont, intMaxSize, objStrFormat)
         ' Example: a measured height of 13.6 with NUM_ADJUSTMENT_HEIGHT 4 returns 17.6.
-        sngDrawHeight = objDrawSize.Height + intAdjusHeight
+        sngDrawHeight = objDrawSize.Height + intAdjustmentHeight
 
         objGraphics.Dispose()
         objBrush.Dispose()
@@ -305,7 +305,6 @@ Public Class clsCom
                         ByVal blnContinue As Boolean) As String
 
         Dim strRes As String = strText
-        Dim strTargetText As String = strText
         Dim objPictureBox As New PictureBox
 
         ' strRes comes back shortened when wider than sngWidth. A non-positive sngWidth disables
@@ -339,7 +338,7 @@ Public Class clsCom
         Dim intMaxSize As Integer = 1024        '取得最大文字列サイズ
         Dim objStrFormat As New System.Drawing.StringFormat
         Dim objDrawSize As SizeF                '描画サイズ
-        Dim intAdjusHeight As Integer = NUM_ADJUSTMENT_HEIGHT
+        Dim intAdjustmentWidth As Integer = NUM_ADJUSTMENT_HEIGHT
 
         objPictureBox.Refresh()
         Dim objGraphics As Graphics = objPictureBox.CreateGraphics()
@@ -348,7 +347,7 @@ Public Class clsCom
         ' 文字列の描画幅を取得する        
         objDrawSize = objGraphics.MeasureString(strText, objFont, intMaxSize, objStrFormat)
         ' The same padding constant is added to widths; a measured width of 50.2 gives 54.2.
-        sngWidth = objDrawSize.Width + intAdjusHeight
+        sngWidth = objDrawSize.Width + intAdjustmentWidth
 
         ' With the default -1 or any value of zero or less, strText is left untouched.
         If sngMaxWidth > 0 Then
@@ -363,7 +362,7 @@ Public Class clsCom
                 For intLoop As Integer = 1 To strText.Length
 
                     objTmpSize = objGraphics.MeasureString(strText.Substring(0, intLoop), objFont, intMaxSize, objStrFormat)
-                    sngDraw = objTmpSize.Width + intAdjusHeight
+                    sngDraw = objTmpSize.Width + intAdjustmentWidth
 
                     ' strText2 still holds the longest prefix that fit.
                     If sngDraw > sngMaxWidth Then
@@ -976,13 +975,12 @@ Public Class clsCom
     Public Shared Function _ValueBtoI( _
                         ByVal blnFlag As Boolean) As Integer
 
-        Dim blnTrue As Boolean = True
         Dim intRes As Integer = 1
 
         If blnFlag = False Then
             intRes = 0
         Else
-            If blnFlag = blnTrue Then
+            If blnFlag = True Then
                 intRes = 1
             End If
         End If

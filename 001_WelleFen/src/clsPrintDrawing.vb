@@ -116,9 +116,6 @@ Public Class clsPrintDrawing
         Dim objPictureBox As PictureBox                                     'ピクチャーボックス
 
         Dim objValue As Object
-        Dim intColWidth() As Integer                                        '列幅
-        Dim sngMinW As Single                                               '最小幅
-        Dim sngMaxW As Single                                               '最大幅
         Dim strText As String                                               'テキスト
         Dim sngWidth1 As Single
         Dim sngWidth2 As Single
@@ -320,7 +317,6 @@ Public Class clsPrintDrawing
 
 
         strRetVal = strText
-        Dim strTextTmp As String = strText
 
         ' コントロール
         objPictureBox = New PictureBox

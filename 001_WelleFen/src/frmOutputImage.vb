@@ -134,8 +134,8 @@ Public Class frmOutputImage
     End Sub
 
     Private Sub btnReference_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReference.Click
-        Dim dlgFile As New FolderBrowserDialog
-        With dlgFile
+        Dim dlgFolder As New FolderBrowserDialog
+        With dlgFolder
             .Description = "描画イメージの出力先"
             .RootFolder = Environment.SpecialFolder.MyComputer
             .SelectedPath = "C:\"

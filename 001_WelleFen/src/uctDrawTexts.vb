@@ -55,7 +55,7 @@ Public Class uctDrawTexts
     ''' sInitialize_Settings fills the controls. Without it, each assignment would redraw from
     ''' half-loaded state and write it back into letTableInfo.
     ''' </summary>
-    Private m_intInitialize As Boolean = True
+    Private m_blnInitialize As Boolean = True
     Private m_blnClipBoard As Boolean = True
 
 
@@ -63,15 +63,15 @@ Public Class uctDrawTexts
     ''' Re-reads the let properties into the controls with redraws suppressed, then redraws once.
     ''' </summary>
     Public Sub _ReLoad()
-        m_intInitialize = True
+        m_blnInitialize = True
         sInitialize_Settings(False)
-        m_intInitialize = False
+        m_blnInitialize = False
         sDrawing_ReviewTable()
     End Sub
-    Private Sub Form11_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
-        m_intInitialize = True
+    Private Sub uctDrawTexts_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+        m_blnInitialize = True
         sInitialize_Settings(True)
-        m_intInitialize = False
+        m_blnInitialize = False
         sDrawing_ReviewTable()
         RichTextBox1.Focus()
     End Sub
@@ -95,16 +95,16 @@ Public Class uctDrawTexts
     Private Sub btnConfirm_Click(sender As System.Object, e As System.EventArgs) Handles btnConfirm.Click
         RaiseEvent Event_Confirm(sender, e)
         If (m_blnClipBoard = True) Then
-            Dim blnOK As Boolean = False
+            Dim blnFailed As Boolean = False
             Try
                 Clipboard.SetText(RichTextBox1.Text)
 
             Catch ex As Exception
-                blnOK = True
+                blnFailed = True
             Finally
 
             End Try
-            If blnOK = True Then
+            If blnFailed = True Then
                 Try
                     Clipboard.Clear()
                     Clipboard.SetText(RichTextBox1.Text)
@@ -195,7 +195,7 @@ Public Class uctDrawTexts
     End Sub
 
     Private Sub RichTextBox1_TextChanged(sender As System.Object, e As System.EventArgs) Handles RichTextBox1.TextChanged
-        If m_intInitialize = True Then
+        If m_blnInitialize = True Then
             Exit Sub
         End If
         sDrawing_ReviewTable()
@@ -227,7 +227,7 @@ Public Class uctDrawTexts
         If cd.ShowDialog() = Windows.Forms.DialogResult.OK Then
             lblTitleColor.ForeColor = cd.Color
         End If
-        If m_intInitialize = True Then
+        If m_blnInitialize = True Then
             Exit Sub
         End If
         sDrawing_ReviewTable()
@@ -255,7 +255,7 @@ Public Class uctDrawTexts
     End Sub
 
     Private Sub ckbTitleColor_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ckbTitleColor.CheckedChanged
-        If m_intInitialize = True Then
+        If m_blnInitialize = True Then
             Exit Sub
         End If
         sDrawing_ReviewTable()
@@ -263,7 +263,7 @@ Public Class uctDrawTexts
     End Sub
 
     Private Sub ckbBackColor_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ckbBackColor.CheckedChanged
-        If m_intInitialize = True Then
+        If m_blnInitialize = True Then
             Exit Sub
         End If
         sDrawing_ReviewTable()
@@ -271,7 +271,7 @@ Public Class uctDrawTexts
     End Sub
 
     Private Sub ckbOnFrameLine_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ckbOnFrameLine.CheckedChanged
-        If m_intInitialize = True Then
+        If m_blnInitialize = True Then
             Exit Sub
         End If
         sDrawing_ReviewTable()
@@ -279,7 +279,7 @@ Public Class uctDrawTexts
     End Sub
 
     Private Sub ckbOnHorizontalLine_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ckbOnHorizontalLine.CheckedChanged
-        If m_intInitialize = True Then
+        If m_blnInitialize = True Then
             Exit Sub
         End If
         sDrawing_ReviewTable()
@@ -287,7 +287,7 @@ Public Class uctDrawTexts
     End Sub
 
     Private Sub ckbOnVerticalLine_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ckbOnVerticalLine.CheckedChanged
-        If m_intInitialize = True Then
+        If m_blnInitialize = True Then
             Exit Sub
         End If
         sDrawing_ReviewTable()
@@ -295,7 +295,7 @@ Public Class uctDrawTexts
     End Sub
 
     Private Sub ckbWordWrap_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ckbWordWrap.CheckedChanged
-        If m_intInitialize = True Then
+        If m_blnInitialize = True Then
             Exit Sub
         End If
         sDrawing_ReviewTable()
@@ -307,7 +307,7 @@ Public Class uctDrawTexts
     End Sub
 
     Private Sub txtWidth_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtWidth.TextChanged
-        If m_intInitialize = True Then
+        If m_blnInitialize = True Then
             Exit Sub
         End If
         sDrawing_ReviewTable()
@@ -492,8 +492,7 @@ Public Class uctDrawTexts
 
             'Line Count
             For i = 0 To RichTextBox1.Lines.Count - 1
-                Dim strWork As String = RichTextBox1.Lines(i)
-                aryText.Add(strWork)
+                aryText.Add(RichTextBox1.Lines(i))
             Next
             ' Clones are used so that clearing letArrayText or letArrayWidth later does not empty
             ' the lists that letTableInfo and the preview hold. The clones are shallow.
@@ -566,7 +565,7 @@ Public Class uctDrawTexts
             Exit Sub
         End If
 
-        Dim dblHeight As Single = clsPrintDrawing._GetDrawSizeHeight(Color.Black, objFont)
+        Dim sngHeight As Single = clsPrintDrawing._GetDrawSizeHeight(Color.Black, objFont)
         ' The first line is offset by a quarter of the line spacing: 4 / 4 = 1 px.
         Dim intYY As Integer = intY + Integer.Parse(m_intLinesSpace / 4)
 
@@ -581,7 +580,7 @@ Public Class uctDrawTexts
             g.DrawString(strLine, objFont, objBrush, intX, intYY)
             ' Each line advances by the measured height plus m_intLinesSpace. With a height of 12,
             ' lines start at y+1, y+17 and y+33.
-            intYY += dblHeight + m_intLinesSpace
+            intYY += sngHeight + m_intLinesSpace
         Next
         objBrush.Dispose()
 
@@ -608,7 +607,7 @@ Public Class uctDrawTexts
         Dim sdcLineColor As Color = IIf(objTableInfo.sdcLineColor.Name <> "0", objTableInfo.sdcLineColor, m_sdcDefaultLineColor)
         Dim sdcForeColor As Color = IIf(objTableInfo.sdcForeColor.Name <> "0", objTableInfo.sdcForeColor, m_sdcDefaultForeColor)
         Dim objFont As Font = objTableInfo.fntFont
-        Dim dblHeight As Single = clsPrintDrawing._GetDrawSizeHeight(Color.Black, objFont)
+        Dim sngHeight As Single = clsPrintDrawing._GetDrawSizeHeight(Color.Black, objFont)
 
         'セル分割
         Dim aryRows As New ArrayList
@@ -671,7 +670,7 @@ Public Class uctDrawTexts
                 intLines = Math.Max(intLines, aryCellLines(intCol).Count)
             Next
             aryRowLines.Add(aryCellLines)
-            intHeight(intRow) = m_intAddStartPosY * 2 + CInt(Math.Ceiling(intLines * dblHeight)) + (intLines - 1) * m_intLinesSpace
+            intHeight(intRow) = m_intAddStartPosY * 2 + CInt(Math.Ceiling(intLines * sngHeight)) + (intLines - 1) * m_intLinesSpace
         Next
         szSize = New Size(intWidth.Sum, intHeight.Sum)
 
@@ -690,7 +689,7 @@ Public Class uctDrawTexts
                 Dim sngY As Single = intYY + m_intAddStartPosY
                 For Each strLine As String In aryRowLines(intRow)(intCol)
                     g.DrawString(strLine, objFont, New SolidBrush(sdcForeColor), intXX + m_intAddStartPosX, sngY)
-                    sngY += dblHeight + m_intLinesSpace
+                    sngY += sngHeight + m_intLinesSpace
                 Next
                 intXX += intWidth(intCol)
             Next

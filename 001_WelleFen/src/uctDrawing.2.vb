@@ -190,14 +190,13 @@ Partial Public Class uctDrawing
   Public Function  _MakeDrawingImage(Optional ByVal intSelectedIndex As Integer = - 1) As Image()
     If (IsNothing(letDatDraw)) Then Return Nothing
 
-    Dim arrImages() As System.Drawing.Image
     Dim clcGroups As Collection
-    Dim arrImages_Sub() As System.Drawing.Image
+    Dim arrImages() As System.Drawing.Image
     ' letSelectedImageIndex is reused as the render target in the loop below and set back from
     ' this copy before every return after the loop starts.
     Dim intSelectedImageIndex_Bkup As Integer = letSelectedImageIndex
 
-    arrImages_Sub  = Nothing
+    arrImages  = Nothing
 
     Dim pic As System.Windows.Forms.PictureBox  = New System.Windows.Forms.PictureBox()
     clcGroups  = New Collection
@@ -257,14 +256,14 @@ Partial Public Class uctDrawing
             Return Nothing
           End If
 
-          If (IsNothing(arrImages_Sub)) Then
-            ReDim arrImages_Sub(0)
+          If (IsNothing(arrImages)) Then
+            ReDim arrImages(0)
           Else
             ' Grows the array by one per image, so entry order follows the first appearance of
             ' each name in letDatDraw. For example, rows naming A, B, A give two images, A then B.
-            ReDim Preserve arrImages_Sub(arrImages_Sub.Count())
+            ReDim Preserve arrImages(arrImages.Count())
           End If
-          arrImages_Sub(arrImages_Sub.Count() - 1)  = pic.Image()
+          arrImages(arrImages.Count() - 1)  = pic.Image()
         Else
           pic.Dispose()
           Me.letSelectedImageIndex  = intSelectedImageIndex_Bkup
@@ -278,7 +277,7 @@ Partial Public Class uctDrawing
     pic.Dispose()
     Me.letSelectedImageIndex  = intSelectedImageIndex_Bkup
 
-    Return arrImages_Sub
+    Return arrImages
 
   End Function
 

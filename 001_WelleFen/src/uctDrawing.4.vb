@@ -10,14 +10,13 @@ Partial Public Class uctDrawing
         For idx As Integer = 1 To 9
             lstSelectItem.Items.Add(idx)
         Next
-        Dim strTempName As String = btnDrawWidth.Text
-        strTempName = strTempName.Replace(FORMAT_DRAWINGWIDTH, "")
+        Dim strWidth As String = btnDrawWidth.Text
+        strWidth = strWidth.Replace(FORMAT_DRAWINGWIDTH, "")
         ' The button text is FORMAT_DRAWINGWIDTH followed by the width. The list holds the widths
         ' 1 to 9, so the width's index is one less, e.g. width 3 is index 2. Setting it raises
         ' SelectedIndexChanged, which writes back the same width.
-        lstSelectItem.SelectedIndex = Integer.Parse(strTempName) - 1
-        Dim point As New Point(270, 104)
-        lstSelectItem.Location = point
+        lstSelectItem.SelectedIndex = Integer.Parse(strWidth) - 1
+        lstSelectItem.Location = New Point(270, 104)
         lstSelectItem.Visible = True
         lstSelectItem.BringToFront()
         lstSelectItem.Focus()
@@ -29,19 +28,18 @@ Partial Public Class uctDrawing
         If letAutoCloseLayerTablePanel = True Then pnlLayerTable.Visible = False
         ' The button text is FORMAT_TRANSPARENT followed by the percentage and "%", as written by
         ' TrackBar1_Scroll. Stripping both leaves the number, e.g. 40.
-        Dim strName As Integer = btnTransparent.Text.Replace(FORMAT_TRANSPARENT, "").Replace("%", "")
+        Dim nPerc As Integer = btnTransparent.Text.Replace(FORMAT_TRANSPARENT, "").Replace("%", "")
         ' The percentage is scaled to an alpha of 0 to 255. The result is rounded to even on
         ' assignment: 50% gives 127.5, stored as 128, and 30% gives 76.5, stored as 76.
-        Dim nTransparent As Integer = 255 * strName / 100
-        Me.lblPercentage.Text = CType(strName, String) & "%"
+        Dim nTransparent As Integer = 255 * nPerc / 100
+        Me.lblPercentage.Text = nPerc & "%"
         ' Refresh repaints the panel first, clearing the previous swatch. The swatch is drawn with
         ' CreateGraphics and is not kept, so any later repaint of the panel erases it.
         Me.pnlSelectItem.Refresh()
         ' Setting Value in code does not raise Scroll, so letTransparent stays as it was until the
         ' user moves the slider.
-        Me.TrackBar1.Value = strName
-        Dim point As New Point(270, 104)
-        Me.pnlSelectItem.Location = point
+        Me.TrackBar1.Value = nPerc
+        Me.pnlSelectItem.Location = New Point(270, 104)
         Me.pnlSelectItem.Visible = True
         Me.pnlSelectItem.BringToFront()
         Dim g As Graphics = pnlSelectItem.CreateGraphics
@@ -126,8 +124,7 @@ Partial Public Class uctDrawing
         ' Clearing this flag makes the first MouseLeave after opening only arm the flag, and only
         ' when letAutoCloseLayerTablePanel is true. A later MouseLeave then hides the panel.
         m_blnVisibleLayerTable = False
-        Dim point As New Point(200, 104)
-        pnlLayerTable.Location = point
+        pnlLayerTable.Location = New Point(200, 104)
         pnlLayerTable.Visible = True
         pnlLayerTable.BringToFront()
         pnlLayerTable.Focus()
@@ -169,14 +166,14 @@ Partial Public Class uctDrawing
         ' 255 * nPerc / 100 is a floating division, rounded to even when stored, e.g. 50 gives
         ' 128. This alpha is what letTransparent receives.
         Dim nTransparent As Integer = 255 * nPerc / 100
-        lblPercentage.Text = CType(nPerc, String) & "%"
+        lblPercentage.Text = nPerc & "%"
         pnlSelectItem.Refresh()
         Dim g As Graphics = Me.pnlSelectItem.CreateGraphics
         Dim s As SolidBrush = New SolidBrush(Color.FromArgb(nTransparent, Color.Black))
         g.FillRectangle(s, 140, 17, 30, 8)
         g.Dispose()
         s.Dispose()
-        Me.btnTransparent.Text = FORMAT_TRANSPARENT & CType(nPerc, String) & "%"
+        Me.btnTransparent.Text = FORMAT_TRANSPARENT & nPerc & "%"
         Me.letTransparent = nTransparent
 
     End Sub
@@ -307,7 +304,7 @@ Partial Public Class uctDrawing
 #End Region
 
 #Region "レイヤーテーブル"
-    Private Sub DataGridView1_CellPainting(sender As System.Object, e As System.Windows.Forms.DataGridViewCellPaintingEventArgs) Handles dgvLayerTable.CellPainting
+    Private Sub dgvLayerTable_CellPainting(sender As System.Object, e As System.Windows.Forms.DataGridViewCellPaintingEventArgs) Handles dgvLayerTable.CellPainting
         If e.ColumnIndex >= 0 And e.RowIndex >= 0 Then
             ' The Focus part is removed so selected cells draw without the focus rectangle. Header
             ' cells, with index -1, keep default painting.
@@ -543,8 +540,8 @@ Partial Public Class uctDrawing
             Return
         End If
 
-        Dim nYes As Boolean = clsCom._MsgConf("可視状態のレイヤーを一つにまとめます。よろしいですか？", "※元に戻すことはできません。ご注意ください。")
-        If nYes = False Then Return
+        Dim blnYes As Boolean = clsCom._MsgConf("可視状態のレイヤーを一つにまとめます。よろしいですか？", "※元に戻すことはできません。ご注意ください。")
+        If blnYes = False Then Return
 
         ' Only the non-target visible rows are removed. The target row stays.
         For idx As Integer = 0 To strCheceks.Length - 1
@@ -689,11 +686,10 @@ Partial Public Class uctDrawing
         End If
 
         '画像の種類（ファイルフィルタ）
-        Dim namesExtension As String() = NAMES_EXTENSION
         Dim fileFilter As String = ""
         ' Extensions are joined with ";". For example, {"*.bmp","*.png"} gives the filter
         ' "画像ファイル|*.bmp;*.png".
-        For Each nm As String In namesExtension
+        For Each nm As String In NAMES_EXTENSION
             If fileFilter <> "" Then fileFilter = fileFilter & ";"
             fileFilter = fileFilter & nm
         Next
@@ -754,9 +750,8 @@ Partial Public Class uctDrawing
         End If
 
         '画像の種類（ファイルフィルタ）
-        Dim namesExtension As String() = NAMES_EXTENSION
         Dim fileFilter As String = ""
-        For Each nm As String In namesExtension
+        For Each nm As String In NAMES_EXTENSION
             If fileFilter <> "" Then fileFilter = fileFilter & ";"
             fileFilter = fileFilter & nm
         Next

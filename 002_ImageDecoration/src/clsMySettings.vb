@@ -3,78 +3,78 @@ Public Class clsMySettings
     Public Shared Property letDateFormat(Optional ByVal blnDateOnly As Boolean = False) As clsCom.g_enmDATE_FORMAT
         Get
             Select Case My.Settings.DateFormat
-                Case 1
+                Case clsCom.g_enmDATE_FORMAT.DATE_NORMAL2
                     Return clsCom.g_enmDATE_FORMAT.DATE_NORMAL2
 
-                Case 2
+                Case clsCom.g_enmDATE_FORMAT.DATE_NORMAL_ALL
                     If blnDateOnly = True Then
                         Return clsCom.g_enmDATE_FORMAT.DATE_NORMAL
                     Else
                         Return clsCom.g_enmDATE_FORMAT.DATE_NORMAL_ALL
                     End If
 
-                Case 3
+                Case clsCom.g_enmDATE_FORMAT.DATE_NORMAL_ALL2
                     If blnDateOnly = True Then
                         Return clsCom.g_enmDATE_FORMAT.DATE_NORMAL2
                     Else
                         Return clsCom.g_enmDATE_FORMAT.DATE_NORMAL_ALL2
                     End If
 
-                Case 4
+                Case clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_DATE
                     Return clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_DATE
 
-                Case 5
+                Case clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_DATE2
                     If blnDateOnly = True Then
                         Return clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_DATE
                     Else
                         Return clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_DATE2
                     End If
 
-                Case 6
+                Case clsCom.g_enmDATE_FORMAT.DATE_TIME
                     Return clsCom.g_enmDATE_FORMAT.DATE_TIME
 
-                Case 7
+                Case clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_ALL
                     If blnDateOnly = True Then
                         Return clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_DATE
                     Else
                         Return clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_ALL
                     End If
 
-                Case 8
+                Case clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_ALL2
                     If blnDateOnly = True Then
                         Return clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_DATE
                     Else
                         Return clsCom.g_enmDATE_FORMAT.DATE_SEIREKI_ALL2
                     End If
 
-                Case 9
+                Case clsCom.g_enmDATE_FORMAT.DATE_WAREKI_DATE
                     Return clsCom.g_enmDATE_FORMAT.DATE_WAREKI_DATE
 
-                Case 10
+                Case clsCom.g_enmDATE_FORMAT.DATE_WAREKI_DATE2
                     If blnDateOnly = True Then
                         Return clsCom.g_enmDATE_FORMAT.DATE_WAREKI_DATE
                     Else
                         Return clsCom.g_enmDATE_FORMAT.DATE_WAREKI_DATE2
                     End If
 
-                Case 11
+                Case clsCom.g_enmDATE_FORMAT.DATE_WAREKI_ALL
                     If blnDateOnly = True Then
                         Return clsCom.g_enmDATE_FORMAT.DATE_WAREKI_DATE
                     Else
                         Return clsCom.g_enmDATE_FORMAT.DATE_WAREKI_ALL
                     End If
 
-                Case 12
+                Case clsCom.g_enmDATE_FORMAT.DATE_WAREKI_ALL2
                     If blnDateOnly = True Then
                         Return clsCom.g_enmDATE_FORMAT.DATE_WAREKI_DATE
                     Else
                         Return clsCom.g_enmDATE_FORMAT.DATE_WAREKI_ALL2
                     End If
 
-                Case 13
+                Case clsCom.g_enmDATE_FORMAT.DATE_NUM
                     Return clsCom.g_enmDATE_FORMAT.DATE_NUM
 
-                Case 14
+                Case clsCom.g_enmDATE_FORMAT.DATE_NUM2
                     If blnDateOnly = True Then
                         Return clsCom.g_enmDATE_FORMAT.DATE_NUM
                     Else

@@ -45,7 +45,7 @@ Public Class frmVersion
     ' / < param name = "sender" > イベント発生元のコントロール <  / param > 
     ' / < param name = "e" > イベントデータ <  / param > 
     ' / < remarks >メモ <  / remarks > 
-    Private Sub frmAppInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmVersion_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call sInitialize_Form()
         Call sInitialize()
     End Sub
@@ -304,13 +304,8 @@ Public Class frmVersion
     ' / > 
     ' / <  / remarks > 
     Private Sub DataGridView1_CellPainting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellPaintingEventArgs) Handles DataGridView1.CellPainting
-        Dim llngColumnIndex, llngRowIndex As Long
-
-        llngColumnIndex = e.ColumnIndex
-        llngRowIndex = e.RowIndex
-
         ' Header cells have index -1 and keep the default painting.
-        If llngColumnIndex >= 0 And llngRowIndex >= 0 Then
+        If e.ColumnIndex >= 0 And e.RowIndex >= 0 Then
 
             With e
                 ' The focus rectangle is left out. SelectionBackColor equals BackColor, so a

@@ -543,7 +543,6 @@ Public Class clsAcc
         Optional ByVal blnTransClearly As Boolean = False) As Boolean
 
         Dim bsb_Result As Boolean = True
-        Dim strErrMess As String = ""
 
         '-----------------------------------------------------------------------
         'Execute.
@@ -610,7 +609,7 @@ Public Class clsAcc
                         m_datDataSet.Tables(0).TableName = Me.letSQLTable
                     End If
 
-                    datDataTable = fblnChange_DataSet_Mask(c_enmMASKTYPE.MASKOFF)
+                    datDataTable = fdatChange_DataSet_Mask(c_enmMASKTYPE.MASKOFF)
 
                     ' Where and sort are DataTable.Select expressions, not SQL. They run in memory
                     ' after unmasking, so they compare clear text. To narrow the read in SQL, use
@@ -678,7 +677,7 @@ Public Class clsAcc
 
                 Dim datDataTable As DataTable
 
-                datDataTable = fblnChange_DataSet_Mask(c_enmMASKTYPE.MASKON)
+                datDataTable = fdatChange_DataSet_Mask(c_enmMASKTYPE.MASKON)
 
                 Call sSetup_DataSet_FromDataTable(datDataTable)
 
@@ -694,7 +693,7 @@ Public Class clsAcc
 
                 Dim datDataTable As DataTable
 
-                datDataTable = fblnChange_DataSet_Mask(c_enmMASKTYPE.MASKON)
+                datDataTable = fdatChange_DataSet_Mask(c_enmMASKTYPE.MASKON)
 
                 Call sSetup_DataSet_FromDataTable(datDataTable)
 
@@ -710,7 +709,7 @@ Public Class clsAcc
 
                 Dim datDataTable As DataTable
 
-                datDataTable = fblnChange_DataSet_Mask(c_enmMASKTYPE.MASKON)
+                datDataTable = fdatChange_DataSet_Mask(c_enmMASKTYPE.MASKON)
 
                 Call sSetup_DataSet_FromDataTable(datDataTable)
 
@@ -1082,7 +1081,7 @@ Public Class clsAcc
 
         Return bsb_Result
     End Function
-    Private Function fblnChange_DataSet_Mask(ByVal intMaskType As Integer) As System.Data.DataTable
+    Private Function fdatChange_DataSet_Mask(ByVal intMaskType As Integer) As System.Data.DataTable
 
         Dim resDataTable As System.Data.DataTable = Nothing
         Dim colSkipColumnName As Collection = Me.fcolGet_Table_Skip_Column(Me.letSQLTable)
@@ -1275,7 +1274,7 @@ Public Class clsAcc
     Private Function fstrMake_SQL(ByVal intSQLFunction As Integer, _
      ByVal datDataRow As DataRow) As String
 
-        Dim blnExecute As Boolean = False
+        Dim blnAutoNumber As Boolean = False
         Dim strUpdate As String = ""
         Dim strInsert As String = ""
         Dim strSQLCommand As String
@@ -1286,19 +1285,16 @@ Public Class clsAcc
         Dim strKeyItems() As String = {"0"}
 
         For intColumn As Integer = 0 To m_datDataSet.Tables(0).Columns.Count - 1
-            Dim objDataType As System.Type = _
-             m_datDataSet.Tables(0).Columns(intColumn).DataType
-
             '-------------------------------------------------------------------
             '  自動採番項目対応
             '-------------------------------------------------------------------
-            blnExecute = False
+            blnAutoNumber = False
             If m_datDataSet.Tables(0).Columns(intColumn).ColumnName <> "" Then
                 For ctr As Integer = 0 To c_strAUTONUMBERITEMS.Length - 1
                     '-----------------------------------------------------------
                     If m_datDataSet.Tables(0).Columns(intColumn).ColumnName = c_strAUTONUMBERITEMS(ctr) Then
                         ' match item name.
-                        blnExecute = True
+                        blnAutoNumber = True
                         Exit For
                     End If
                 Next
@@ -1319,7 +1315,7 @@ Public Class clsAcc
                     ' autonumber test, so an autonumber column is left out cleanly only when it
                     ' comes first, as seq_no does in t_draw.
                     Case c_enmSQLFUNCTION.INSERT_SQL
-                        If blnExecute = False Then
+                        If blnAutoNumber = False Then
                             If strUpdate.Length > 0 Then strUpdate += ","
                             strInsert += m_datDataSet.Tables(0).Columns(intColumn).ColumnName
 
@@ -1341,7 +1337,7 @@ Public Class clsAcc
                             End If
                         Next
 
-                        If blnExecute = False Then
+                        If blnAutoNumber = False Then
                             strInsert += m_datDataSet.Tables(0).Columns(intColumn).ColumnName & " = "
                             strInsert += fstrQuote_SQLValue(datDataRow.Item(intColumn))
                             '-------------------------------------------------------
@@ -1449,8 +1445,6 @@ Public Class clsAcc
         ByVal strValue As String) As Boolean
 
         Dim bsb_Result As Boolean = True
-
-        Dim strRes As String = ""
 
         Dim datDataTable As DataTable = Nothing
 

@@ -31,9 +31,9 @@ Partial Public Class uctDrawing
         Dim intClickY As Integer
         Dim idx As Integer
         Dim idxTart As Integer = -1
-        Dim lngItem3 As Long
+        Dim lngSubNo As Long
         Dim lngCurNo As Long
-        Dim strItem3 As String
+        Dim strSubNo As String
         Dim strImageName As String = letImageNames(letSelectedImageIndex)
         '2016.01.18
         '最後の１行を削除にした
@@ -58,11 +58,11 @@ Partial Public Class uctDrawing
         End If
         If (idxTart = -1) Then Return True
 
-        ' code03 is the id that linked items carry in code04 to code07. When it is empty, lngItem3
+        ' code03 is the id that linked items carry in code04 to code07. When it is empty, lngSubNo
         ' stays 0, so rows whose link value is 0 also count as linked.
-        strItem3 = CStr(letDatDraw.Rows(idxTart)("code03"))
-        If (strItem3 <> "") Then
-            lngItem3 = CLng(letDatDraw.Rows(idxTart)("code03"))
+        strSubNo = CStr(letDatDraw.Rows(idxTart)("code03"))
+        If (strSubNo <> "") Then
+            lngSubNo = CLng(letDatDraw.Rows(idxTart)("code03"))
         End If
         intItem7 = CInt(letDatDraw.Rows(idxTart)("item7"))
         intItem8 = CInt(letDatDraw.Rows(idxTart)("item8"))
@@ -71,24 +71,24 @@ Partial Public Class uctDrawing
 
         With letDatDraw
             '石類描画
-            strItem3 = ""
+            strSubNo = ""
 
             ' Only modes 12 to 15 touch other rows. For mode 11 or any other value, only the
             ' item's own row is removed further down.
             Select Case (.Rows(idxTart)("item6"))
-                Case draw_mode(11)
+                Case draw_mode(ENUM_DRAWINGTYPE.DRAW_NONE)
                 ' Items linked through code04 are deleted outright. Mode 12 is in the skip list,
                 ' so the target row itself is never deleted here.
-                Case draw_mode(12)  '１箇所
+                Case draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_COPY)  '１箇所
                     For idx = letDatDraw.Rows.Count - 1 To 0 Step -1
                         Select Case (letDatDraw.Rows(idx)("item6"))
-                            Case draw_mode(11), draw_mode(12), draw_mode(13), draw_mode(14), draw_mode(15)
+                            Case draw_mode(ENUM_DRAWINGTYPE.DRAW_NONE), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_COPY), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_DELETE), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_HOLIZONTAL), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_VERTICAL)
 
                             Case Else
-                                strItem3 = CStr(letDatDraw.Rows(idx)("code04"))
-                                If strItem3 <> "" Then
-                                    lngCurNo = Long.Parse(strItem3)
-                                    If lngItem3 = lngCurNo Then
+                                strSubNo = CStr(letDatDraw.Rows(idx)("code04"))
+                                If strSubNo <> "" Then
+                                    lngCurNo = Long.Parse(strSubNo)
+                                    If lngSubNo = lngCurNo Then
                                         letDatDraw.Rows(idx).Delete()
                                         idxTart = idxTart - 1
                                     End If
@@ -97,23 +97,23 @@ Partial Public Class uctDrawing
                     Next
                 ' Mode 13 hid items rather than deleting them. Clearing code05 and setting item1
                 ' back to 0 makes the redraw show them again.
-                Case draw_mode(13)
+                Case draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_DELETE)
                     For idx = letDatDraw.Rows.Count - 1 To 0 Step -1
                         Select Case (letDatDraw.Rows(idx)("item6"))
                             ' Mode 12 is not skipped here, so items drawn in mode 12 can be
                             ' restored.
-                            Case draw_mode(11), draw_mode(13), draw_mode(14), draw_mode(15)
+                            Case draw_mode(ENUM_DRAWINGTYPE.DRAW_NONE), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_DELETE), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_HOLIZONTAL), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_VERTICAL)
 
                             Case Else
-                                strItem3 = CStr(letDatDraw.Rows(idx)("code05"))
-                                If strItem3 <> "" Then
-                                    lngCurNo = Long.Parse(strItem3)
+                                strSubNo = CStr(letDatDraw.Rows(idx)("code05"))
+                                If strSubNo <> "" Then
+                                    lngCurNo = Long.Parse(strSubNo)
                                     intClickX = CInt(letDatDraw.Rows(idx)("item7"))
                                     intClickY = CInt(letDatDraw.Rows(idx)("item8"))
                                     ' Only click points strictly inside the target's box count.
                                     ' With item7 = 10 and item9 = 50, X from 11 to 49 matches, but
                                     ' 10 and 50 do not.
-                                    If (intItem7 < intClickX And intClickX < intItem9) AndAlso (intItem8 < intClickY And intClickY < intItem10) AndAlso (lngItem3 = lngCurNo) Then
+                                    If (intItem7 < intClickX And intClickX < intItem9) AndAlso (intItem8 < intClickY And intClickY < intItem10) AndAlso (lngSubNo = lngCurNo) Then
                                         letDatDraw.Rows(idx)("code05") = ""
                                         letDatDraw.Rows(idx)("item1") = 0
                                     End If
@@ -122,18 +122,18 @@ Partial Public Class uctDrawing
                     Next
                 ' Mode 14 also changed the vertical extent. item36 must hold at least four numeric
                 ' parts split by _@_, and parts 1 and 3 go back into item8 and item10.
-                Case draw_mode(14)
+                Case draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_HOLIZONTAL)
                     For idx = letDatDraw.Rows.Count - 1 To 0 Step -1
                         Select Case (letDatDraw.Rows(idx)("item6"))
-                            Case draw_mode(11), draw_mode(13), draw_mode(14), draw_mode(15)
+                            Case draw_mode(ENUM_DRAWINGTYPE.DRAW_NONE), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_DELETE), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_HOLIZONTAL), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_VERTICAL)
 
                             Case Else
-                                strItem3 = CStr(letDatDraw.Rows(idx)("code06"))
-                                If strItem3 <> "" Then
-                                    lngCurNo = Long.Parse(strItem3)
+                                strSubNo = CStr(letDatDraw.Rows(idx)("code06"))
+                                If strSubNo <> "" Then
+                                    lngCurNo = Long.Parse(strSubNo)
                                     intClickX = CInt(letDatDraw.Rows(idx)("item7"))
                                     intClickY = CInt(letDatDraw.Rows(idx)("item8"))
-                                    If (intItem7 < intClickX And intClickX < intItem9) AndAlso (intItem8 < intClickY And intClickY < intItem10) AndAlso (lngItem3 = lngCurNo) Then
+                                    If (intItem7 < intClickX And intClickX < intItem9) AndAlso (intItem8 < intClickY And intClickY < intItem10) AndAlso (lngSubNo = lngCurNo) Then
                                         Dim strTmpUndoData As String = CStr(letDatDraw.Rows(idx)("item36"))
                                         Dim strTmp() As String = Nothing
                                         strTmp = Split(strTmpUndoData, "_@_")
@@ -149,18 +149,18 @@ Partial Public Class uctDrawing
                     Next
                 ' Mode 15 restores the horizontal extent: item7 and item9 are reset from parts 0
                 ' and 2 of item36.
-                Case draw_mode(15)
+                Case draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_VERTICAL)
                     For idx = letDatDraw.Rows.Count - 1 To 0 Step -1
                         Select Case (letDatDraw.Rows(idx)("item6"))
-                            Case draw_mode(11), draw_mode(13), draw_mode(14), draw_mode(15)
+                            Case draw_mode(ENUM_DRAWINGTYPE.DRAW_NONE), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_DELETE), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_HOLIZONTAL), draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_VERTICAL)
 
                             Case Else
-                                strItem3 = CStr(letDatDraw.Rows(idx)("code07"))
-                                If strItem3 <> "" Then
-                                    lngCurNo = Long.Parse(strItem3)
+                                strSubNo = CStr(letDatDraw.Rows(idx)("code07"))
+                                If strSubNo <> "" Then
+                                    lngCurNo = Long.Parse(strSubNo)
                                     intClickX = CInt(letDatDraw.Rows(idx)("item7"))
                                     intClickY = CInt(letDatDraw.Rows(idx)("item8"))
-                                    If (intItem7 < intClickX And intClickX < intItem9) AndAlso (intItem8 < intClickY And intClickY < intItem10) AndAlso (lngItem3 = lngCurNo) Then
+                                    If (intItem7 < intClickX And intClickX < intItem9) AndAlso (intItem8 < intClickY And intClickY < intItem10) AndAlso (lngSubNo = lngCurNo) Then
                                         Dim strTmpUndoData As String = CStr(letDatDraw.Rows(idx)("item36"))
                                         Dim strTmp() As String = Nothing
                                         strTmp = Split(strTmpUndoData, "_@_")
@@ -220,12 +220,12 @@ Partial Public Class uctDrawing
             letDatDraw.Rows.Clear()
         Else
             'letDatDrawのコピー作成
-            Dim [strImageName] As String = letImageNames(letSelectedImageIndex)
+            Dim strImageName As String = letImageNames(letSelectedImageIndex)
             Dim datTmp As DataTable = letDatDraw.Clone
             ' Quotes in the image name are doubled so the Select filter stays a valid string
             ' literal. Rows of the other images are imported into an empty clone with the same
             ' columns, and letDatDraw is replaced by a copy of that clone.
-            Dim drwFind As DataRow() = letDatDraw.Select("item5 <> '" & Replace([strImageName], "'", "''") & "'")
+            Dim drwFind As DataRow() = letDatDraw.Select("item5 <> '" & Replace(strImageName, "'", "''") & "'")
             For idx As Integer = 0 To drwFind.Count - 1
                 datTmp.ImportRow(drwFind(idx))
             Next
@@ -313,13 +313,13 @@ Partial Public Class uctDrawing
             Dim j As Integer
             For j = letGridWidth To PictureBox1.Image.Height Step letGridWidth
                 'この線はグリッド幅ずつ縦に進み、画像の幅の長さの線（grid行）を引く
-                grp.DrawLine(penGrid, CInt(0), CInt(j), CInt(PictureBox1.Image.Width), CInt(j))
+                grp.DrawLine(penGrid, 0, j, PictureBox1.Image.Width, j)
             Next
 
             Dim i As Integer
             For i = letGridWidth To PictureBox1.Image.Width Step letGridWidth
                 'この線はiはグリッド幅ずつ横に進み、画像の高さの長さの線（grid列）を引く
-                grp.DrawLine(penGrid, CInt(i), CInt(0), CInt(i), CInt(PictureBox1.Image.Height))
+                grp.DrawLine(penGrid, i, 0, i, PictureBox1.Image.Height)
             Next
             grp.Dispose()
             penGrid.Dispose()
@@ -340,16 +340,16 @@ Partial Public Class uctDrawing
         strAryItem = Split(strTemp_DrawItem, "_@_")
 
         For Each strTemp_DrawItem In strAryItem
-            Dim strNum1 As String = strTemp_DrawItem.Substring(0, 1)
-            Dim strNum2 As String = strTemp_DrawItem.Substring(1, 1)
-            If (strNum2 = "1") Then
+            Dim strLayerCode As String = strTemp_DrawItem.Substring(0, 1)
+            Dim strVisible As String = strTemp_DrawItem.Substring(1, 1)
+            If (strVisible = "1") Then
                 '表示項目なので描く
             Else
                 '書かない
                 Continue For
             End If
 
-            Dim drwfindRowArray As DataRow() = letDatDraw.Select("code02 = '" & strNum1 & "'")
+            Dim drwfindRowArray As DataRow() = letDatDraw.Select("code02 = '" & strLayerCode & "'")
             For Each drwfindROW As DataRow In drwfindRowArray
                 ' item1 = 1 marks a hidden item. Undoing modes 13 to 15 sets it back to 0.
                 If drwfindROW("item1") = 1 Then

@@ -75,7 +75,7 @@ Partial Public Class uctDrawing
                 drTmp.Item("item3") = Now.ToString("yyyy/MM/dd HH:mm:ss")
                 drTmp.Item("item4") = ""
                 drTmp.Item("item5") = letImageNames(letSelectedImageIndex)
-                drTmp.Item("item6") = draw_mode(13) '選択範囲削除
+                drTmp.Item("item6") = draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_DELETE) '選択範囲削除
                 drTmp.Item("item7") = m_meaPosStart.X
                 drTmp.Item("item8") = m_meaPosStart.Y
                 drTmp.Item("item9") = m_meaPosEnd.X
@@ -117,7 +117,6 @@ Partial Public Class uctDrawing
             Case ENUM_RANGE_ACTION.DO_HOLIZONTAL_INLINE
 
                 ' 選択された範囲のx,yの最小値を求める
-                Dim blnMove As Boolean = False
                 ' 30000 is only the starting minimum. If no row lies inside the selection, it is
                 ' never applied, because the second loop matches no row either. As in the copy,
                 ' only live rows (item1 = 0) count, so rows hidden by a range delete stay hidden.
@@ -164,7 +163,7 @@ Partial Public Class uctDrawing
                                                             letDatDraw.Rows(i).Item("item10").ToString
 
                         Select Case letDatDraw.Rows(i).Item("item6")
-                            Case draw_mode(7), draw_mode(6), draw_mode(5), draw_mode(4)
+                            Case draw_mode(ENUM_DRAWINGTYPE.DRAW_CIRCLE), draw_mode(ENUM_DRAWINGTYPE.DRAW_CIRCLE_FRAME), draw_mode(ENUM_DRAWINGTYPE.DRAW_SQUARE), draw_mode(ENUM_DRAWINGTYPE.DRAW_SQUARE_FRAME)
                             Case Else
                                 ' For modes other than draw_mode(4) to draw_mode(7), item10 moves
                                 ' by the same amount as item8, which keeps the height. It reads
@@ -194,7 +193,7 @@ Partial Public Class uctDrawing
                 drTmp.Item("item3") = Now.ToString("yyyy/MM/dd HH:mm:ss")
                 drTmp.Item("item4") = ""
                 drTmp.Item("item5") = letImageNames(letSelectedImageIndex)
-                drTmp.Item("item6") = draw_mode(14) '水平にそろえる
+                drTmp.Item("item6") = draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_HOLIZONTAL) '水平にそろえる
                 drTmp.Item("item7") = m_meaPosStart.X
                 drTmp.Item("item8") = m_meaPosStart.Y
                 drTmp.Item("item9") = m_meaPosEnd.X
@@ -233,7 +232,6 @@ Partial Public Class uctDrawing
             Case ENUM_RANGE_ACTION.DO_VERTICAL_INLINE
 
                 ' 選択された範囲のx,yの最小値を求める
-                Dim blnMove As Boolean = False
                 Dim lngTmpX As Integer = 30000
                 Dim lngTmpY As Integer = 30000
                 Dim lngCount As Integer = letDatDraw.Rows.Count - 1
@@ -274,7 +272,7 @@ Partial Public Class uctDrawing
                                                                 letDatDraw.Rows(i).Item("item10").ToString
 
                         Select Case letDatDraw.Rows(i).Item("item6")
-                            Case draw_mode(7), draw_mode(6), draw_mode(5), draw_mode(4)
+                            Case draw_mode(ENUM_DRAWINGTYPE.DRAW_CIRCLE), draw_mode(ENUM_DRAWINGTYPE.DRAW_CIRCLE_FRAME), draw_mode(ENUM_DRAWINGTYPE.DRAW_SQUARE), draw_mode(ENUM_DRAWINGTYPE.DRAW_SQUARE_FRAME)
                             Case Else
                                 ' This is the horizontal case on the other axis. item9 moves by
                                 ' the same amount as item7 and reads item7 before it changes,
@@ -301,7 +299,7 @@ Partial Public Class uctDrawing
                 drTmp.Item("item3") = Now.ToString("yyyy/MM/dd HH:mm:ss")
                 drTmp.Item("item4") = ""
                 drTmp.Item("item5") = letImageNames(letSelectedImageIndex)
-                drTmp.Item("item6") = draw_mode(15) '垂直にそろえる
+                drTmp.Item("item6") = draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_VERTICAL) '垂直にそろえる
                 drTmp.Item("item7") = m_meaPosStart.X
                 drTmp.Item("item8") = m_meaPosStart.Y
                 drTmp.Item("item9") = m_meaPosEnd.X
@@ -348,7 +346,6 @@ Partial Public Class uctDrawing
     '範囲選択後、範囲をコピーする
     Private Function fblnCopy_RangeDrawDat(ByVal intPosX As Integer, intPosY As Integer) As Boolean
         Dim lngUniqueNo As Long = flngGet_UniqueNo()
-        Dim blnRet As Boolean = False
         Dim drTmp As DataRow
         ' This is the offset from the selection's start corner to the clicked point. A selection
         ' starting at (100, 50) and a click at (300, 80) give (200, 30), so a shape starting at
@@ -374,7 +371,7 @@ Partial Public Class uctDrawing
 
                 letDatDraw.Rows(i).Item("item1") = 0
                 Select Case letDatDraw.Rows(i).Item("item6")
-                    Case draw_mode(7), draw_mode(6), draw_mode(5), draw_mode(4)
+                    Case draw_mode(ENUM_DRAWINGTYPE.DRAW_CIRCLE), draw_mode(ENUM_DRAWINGTYPE.DRAW_CIRCLE_FRAME), draw_mode(ENUM_DRAWINGTYPE.DRAW_SQUARE), draw_mode(ENUM_DRAWINGTYPE.DRAW_SQUARE_FRAME)
                     Case Else
                         lngItem9 = lngItem9 + intMovePosX
                         lngItem10 = lngItem10 + intMovePosY
@@ -451,7 +448,7 @@ Partial Public Class uctDrawing
         drTmp.Item("item3") = Now.ToString("yyyy/MM/dd HH:mm:ss")
         drTmp.Item("item4") = ""
         drTmp.Item("item5") = letImageNames(letSelectedImageIndex)
-        drTmp.Item("item6") = draw_mode(12) 'コピー
+        drTmp.Item("item6") = draw_mode(ENUM_DRAWINGTYPE.DRAW_RANGE_COPY) 'コピー
         drTmp.Item("item7") = m_meaPosStart.X
         drTmp.Item("item8") = m_meaPosStart.Y
         drTmp.Item("item9") = m_meaPosEnd.X
@@ -493,7 +490,7 @@ Partial Public Class uctDrawing
     '新規ユニークNO取得処理
     Private Function flngGet_UniqueNo() As Long
         ' Each call returns the previous value plus one.
-        m_lngSeqCount = m_lngSeqCount + CLng(1)
+        m_lngSeqCount = m_lngSeqCount + 1
         Return m_lngSeqCount
     End Function
 

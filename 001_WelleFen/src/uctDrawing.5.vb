@@ -20,7 +20,7 @@ Partial Public Class uctDrawing
     Private Sub mnuS2OutputImages_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuS2OutputImages.Click
 
         Dim imgImage() As Image = Nothing
-        Dim bln As Boolean
+        Dim blnHasImage As Boolean
 
         If Me.letSelectionOne = True Then
             imgImage = Me._MakeDrawingImage(Me.letSelectedImageIndex)
@@ -28,13 +28,13 @@ Partial Public Class uctDrawing
             imgImage = Me._MakeDrawingImage(-1)
         End If
 
-        bln = False
+        blnHasImage = False
         ' Both Nothing and an empty array mean there is nothing to export. The method warns and
         ' returns before the dialog opens.
         If (Not (IsNothing(imgImage))) AndAlso imgImage.Count > 0 Then
-            bln = True
+            blnHasImage = True
         End If
-        If bln = False Then
+        If blnHasImage = False Then
             Call clsCom._MsgWrn("出力対象のイメージが見つかりません。", "")
             Exit Sub
         End If
@@ -355,9 +355,7 @@ Partial Public Class uctDrawing
         End If
 
         'キャンバスイメージの初期値取得
-        Dim blnOnListLoad As Boolean = Me.fblnReImage_PictureBox(Me.PictureBox1, Me.letSelectedImageIndex)
-
-        If blnOnListLoad = True Then
+        If Me.fblnReImage_PictureBox(Me.PictureBox1, Me.letSelectedImageIndex) = True Then
             ' Drawing data is read only when the canvas image loaded. A read failure warns and
             ' skips the remaining setup.
             If fblnRead_DrawDat(Nothing) = False Then
@@ -396,7 +394,7 @@ Partial Public Class uctDrawing
 
         Dim imgImage As Image
         Dim strImageName As String      'イメージファイル名称
-        Dim iiCode As Integer
+        Dim intImageIndex As Integer
 
         Dim files(), filesex() As String
         Dim filesall() As String
@@ -437,7 +435,7 @@ Partial Public Class uctDrawing
             End If
         Next
 
-        iiCode = 0
+        intImageIndex = 0
         m_imgImageList.Images.Clear()
         lsvImage.Items.Clear()
 
@@ -464,8 +462,8 @@ Partial Public Class uctDrawing
             m_imgImageList.Images.Add(imgImage)
             ' The image list index, ListView item index and letImageNames index stay equal.
             ' letSelectedImageIndex is used as all three.
-            lsvImage.Items.Add(strImageName, iiCode)
-            iiCode += 1
+            lsvImage.Items.Add(strImageName, intImageIndex)
+            intImageIndex += 1
 
         Next
 
@@ -486,7 +484,7 @@ Partial Public Class uctDrawing
 
         Dim imgImage As Image
         Dim strImageName As String      'スタンプファイル名称
-        Dim iiCode As Integer
+        Dim intImageIndex As Integer
 
         Dim files(), filesex() As String
         Dim filesall() As String
@@ -521,7 +519,7 @@ Partial Public Class uctDrawing
         Next
 
 
-        iiCode = 0
+        intImageIndex = 0
         m_imgStampList.Images.Clear()
         lsvStamp.Items.Clear()
 
@@ -545,8 +543,8 @@ Partial Public Class uctDrawing
             m_imgStampList.Images.Add(imgImage)
             ' The stamp ListView, m_imgStampList and letStampNames share one index, as
             ' letSelectedStampIndex assumes.
-            lsvStamp.Items.Add(strImageName, iiCode)
-            iiCode += 1
+            lsvStamp.Items.Add(strImageName, intImageIndex)
+            intImageIndex += 1
 
         Next
 

@@ -192,7 +192,7 @@ Partial Public Class uctDrawing
         Dim strImageInfo As String
         ' This is evaluated for every command, not only stamps, so letSelectedStampIndex must be a
         ' valid index into letStampNames whenever a tool is chosen.
-        Dim strSelectedRectName As String = letStampNames(letSelectedStampIndex)
+        Dim strSelectedStampName As String = letStampNames(letSelectedStampIndex)
         Dim sclButton_SelectImage As Color = Color.LightPink
         ' Every tool button is reset first, so only the one picked below stays highlighted.
         btnDefault.BackColor = SystemColors.Control
@@ -281,8 +281,8 @@ Partial Public Class uctDrawing
         ' preview shows the tool button image chosen above.
         Select Case enmCurCommand
             Case ENUM_DRAWINGTYPE.DRAW_STAMP
-                objImage = _GetImage(letStampPath, strSelectedRectName)
-                strImageInfo = strSelectedRectName
+                objImage = _GetImage(letStampPath, strSelectedStampName)
+                strImageInfo = strSelectedStampName
                 ' The name is cut at its first dot, so "mark.png" at 40x30 is shown as
                 ' "mark(40x30)".
                 If strImageInfo.IndexOf(".") > -1 Then strImageInfo = strImageInfo.Substring(0, strImageInfo.IndexOf("."))
@@ -444,7 +444,7 @@ Partial Public Class uctDrawing
         letDrawWidth = 1
         letTransparent = 50
         letStampDirection = 0
-        letClickPoint = 0
+        letClickPoint = ENUM_CLICKPOINT.CLICK_CENTER
         ' sClick_Action indexes both name arrays at these indices, so the arrays must be filled
         ' again before the next tool is chosen.
         letSelectedImageIndex = 0

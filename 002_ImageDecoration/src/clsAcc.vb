@@ -97,7 +97,7 @@ Public Class clsAcc
                     .letSQLSort = ""
                     .letSQLTable = "t_application"
                     .letSQLWhere = ""
-                    blnRet = .[_SelectSQL]()
+                    blnRet = ._SelectSQL()
 
                     If blnRet Then
                         datDataTable = .letDataTable
@@ -346,7 +346,7 @@ Public Class clsAcc
 
         If Me.letAccessDBFile = "" Then Return False
 
-        Dim blnRes As Boolean = Me.[_OpenDB](m_sqlDBConn, Me.letAccessDBFile)
+        Dim blnRes As Boolean = Me._OpenDB(m_sqlDBConn, Me.letAccessDBFile)
 
         If blnRes = False And Me.letCritical Then
             clsCom._MsgCri("データベースアクセスエラー", Me.letErrorMessage)
@@ -391,7 +391,7 @@ Public Class clsAcc
     ''' </summary>
     Public Function _InsertSQLTransaction(Optional blnAutoDBControl As Boolean = True) As Boolean
 
-        Dim blnRes As Boolean = Me.[fblnExecute_SQL](c_enmSQLFUNCTION.INSERT_SQL, _
+        Dim blnRes As Boolean = Me.fblnExecute_SQL(c_enmSQLFUNCTION.INSERT_SQL, _
             blnAutoDBControl, True)
         If blnRes = False And Me.letCritical Then
             clsCom._MsgCri("データベースアクセスエラー", Me.letErrorMessage)
@@ -401,7 +401,7 @@ Public Class clsAcc
     End Function
     Public Function _UpdateSQLTransaction(Optional blnAutoDBControl As Boolean = True) As Boolean
 
-        Dim blnRes As Boolean = Me.[fblnExecute_SQL](c_enmSQLFUNCTION.UPDATE_SQL, _
+        Dim blnRes As Boolean = Me.fblnExecute_SQL(c_enmSQLFUNCTION.UPDATE_SQL, _
             blnAutoDBControl, True)
         If blnRes = False And Me.letCritical Then
             clsCom._MsgCri("データベースアクセスエラー", Me.letErrorMessage)
@@ -411,7 +411,7 @@ Public Class clsAcc
     End Function
     Public Function _DeleteSQLTransaction(Optional blnAutoDBControl As Boolean = True) As Boolean
 
-        Dim blnRes As Boolean = Me.[fblnExecute_SQL](c_enmSQLFUNCTION.DELETE_SQL, _
+        Dim blnRes As Boolean = Me.fblnExecute_SQL(c_enmSQLFUNCTION.DELETE_SQL, _
             blnAutoDBControl, True)
         If blnRes = False And Me.letCritical Then
             clsCom._MsgCri("データベースアクセスエラー", Me.letErrorMessage)
@@ -457,7 +457,7 @@ Public Class clsAcc
     ''' without one.
     ''' </summary>
     Public Function _VACUUM() As Boolean
-        Dim blnRes As Boolean = Me.[fblnExecute_SQL](c_enmSQLFUNCTION.VACUUM_SQL, _
+        Dim blnRes As Boolean = Me.fblnExecute_SQL(c_enmSQLFUNCTION.VACUUM_SQL, _
            True, False)
         If blnRes = False And Me.letCritical Then
             clsCom._MsgCri("データベースアクセスエラー", Me.letErrorMessage)
@@ -469,7 +469,7 @@ Public Class clsAcc
     '   単一レコード更新 メソッド
     '!!---------------------------------------------------------------------!!
     Public Function _SelectSQL(Optional blnAutoDBControl As Boolean = True) As Boolean
-        Dim blnRes As Boolean = Me.[fblnExecute_SQL](c_enmSQLFUNCTION.SELECT_SQL, _
+        Dim blnRes As Boolean = Me.fblnExecute_SQL(c_enmSQLFUNCTION.SELECT_SQL, _
             blnAutoDBControl, False)
         If blnRes = False And Me.letCritical Then
             clsCom._MsgCri("データベースアクセスエラー", Me.letErrorMessage)
@@ -477,7 +477,7 @@ Public Class clsAcc
         Return blnRes
     End Function
     Public Function _SelectSQL2(Optional blnAutoDBControl As Boolean = True) As Boolean
-        Dim blnRes As Boolean = Me.[fblnExecute_SQL](c_enmSQLFUNCTION.SELECT_SQL2, _
+        Dim blnRes As Boolean = Me.fblnExecute_SQL(c_enmSQLFUNCTION.SELECT_SQL2, _
             blnAutoDBControl, False)
         If blnRes = False And Me.letCritical Then
             clsCom._MsgCri("データベースアクセスエラー", Me.letErrorMessage)
@@ -485,7 +485,7 @@ Public Class clsAcc
         Return blnRes
     End Function
     Public Function _InsertSQL(Optional blnAutoDBControl As Boolean = True) As Boolean
-        Dim blnRes As Boolean = Me.[fblnExecute_SQL](c_enmSQLFUNCTION.INSERT_SQL, _
+        Dim blnRes As Boolean = Me.fblnExecute_SQL(c_enmSQLFUNCTION.INSERT_SQL, _
             blnAutoDBControl, False)
         If blnRes = False And Me.letCritical Then
             clsCom._MsgCri("データベースアクセスエラー", Me.letErrorMessage)
@@ -494,7 +494,7 @@ Public Class clsAcc
     End Function
     Public Function _UpdateSQL(Optional blnAutoDBControl As Boolean = True) As Boolean
 
-        Dim blnRes As Boolean = Me.[fblnExecute_SQL](c_enmSQLFUNCTION.UPDATE_SQL, _
+        Dim blnRes As Boolean = Me.fblnExecute_SQL(c_enmSQLFUNCTION.UPDATE_SQL, _
             blnAutoDBControl, False)
         If blnRes = False And Me.letCritical Then
             clsCom._MsgCri("データベースアクセスエラー", Me.letErrorMessage)
@@ -504,7 +504,7 @@ Public Class clsAcc
     End Function
     Public Function _DeleteSQL(Optional blnAutoDBControl As Boolean = True) As Boolean
 
-        Dim blnRes As Boolean = Me.[fblnExecute_SQL](c_enmSQLFUNCTION.DELETE_SQL, _
+        Dim blnRes As Boolean = Me.fblnExecute_SQL(c_enmSQLFUNCTION.DELETE_SQL, _
             blnAutoDBControl, False)
         If blnRes = False And Me.letCritical Then
             clsCom._MsgCri("データベースアクセスエラー", Me.letErrorMessage)
@@ -516,10 +516,10 @@ Public Class clsAcc
     '   オプションアクセス用
     '---------------------------------------------------------------------------
     Public Function _GetOption(ByVal strKeyCode As String) As String
-        Return Me.[fstrGet_OptionValue](strKeyCode)
+        Return Me.fstrGet_OptionValue(strKeyCode)
     End Function
     Public Function _SetOption(ByVal strKeyCode As String, ByVal strValue As String) As Boolean
-        Return Me.[fblnSet_OptionValue](strKeyCode, strValue)
+        Return Me.fblnSet_OptionValue(strKeyCode, strValue)
     End Function
 
     '---------------------------------------------------------------------------
@@ -590,7 +590,7 @@ Public Class clsAcc
                 Return False
             End If
 
-            If Me.[_OpenDB](m_sqlDBConn, Me.letAccessDBFile) = False Then
+            If Me._OpenDB(m_sqlDBConn, Me.letAccessDBFile) = False Then
                 Return False
             End If
         End If
@@ -731,7 +731,7 @@ Public Class clsAcc
         '-----------------------------------------------------------------------
         If blnAutoDBControl = True Then
 
-            If Me.[_CloseDB](m_sqlDBConn) = False Then
+            If Me._CloseDB(m_sqlDBConn) = False Then
                 bsb_Result = False
             End If
         End If
@@ -1422,7 +1422,7 @@ Public Class clsAcc
             .letSQLSort = ""
             .letSQLCommand = ""
             .letClearDataRow = False
-            If .[_SelectSQL]() Then
+            If ._SelectSQL() Then
                 If .letDBCount > 0 Then
 
                     datDataTable = .letDataTable
@@ -1455,7 +1455,7 @@ Public Class clsAcc
             .letSQLCommand = ""
             .letClearDataRow = False
 
-            If .[_SelectSQL]() Then
+            If ._SelectSQL() Then
                 '---------------------------------------------------------------
                 If .letDBCount > 0 Then
                     datDataTable = .letDataTable
@@ -1483,7 +1483,7 @@ Public Class clsAcc
                 ' Asks for an empty t_option table as the template for the new row.
                 .letClearDataRow = True
 
-                If .[_SelectSQL]() Then
+                If ._SelectSQL() Then
                     datDataTable = .letDataTable
                 End If
 
@@ -1498,7 +1498,7 @@ Public Class clsAcc
             End With
 
             Me.letDataTable = datDataTable
-            Return Me.[_InsertSQL]()
+            Return Me._InsertSQL()
             '-------------------------------------------------------------------
         Else
             '-------------------------------------------------------------------

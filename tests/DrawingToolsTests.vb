@@ -172,7 +172,7 @@ Public Class DrawingToolsTests
 
     <Fact>
     Public Sub ImageList_TakesDroppedImageFiles()
-        Dim strDrop As String = fstrFolder("red.png", Color.Red)
+        Dim strDrop As String = fstrFolder("red.jpg", Color.Red)
         Dim strPath As String = fstrFolder("blue.png", Color.Blue)
         Dim frm As Form = Nothing
         Dim objDraw As uctDrawing = D.fobjHost(frm, strPath, strPath)
@@ -180,18 +180,21 @@ Public Class DrawingToolsTests
         Dim lsv As ListView = objDraw.Controls.Find("lsvImage", True)(0)
         ' Windows Forms raises the drop events only on a control that allows dropping.
         Assert.True(lsv.AllowDrop)
+        ' The chosen image stays chosen when a dropped file lists before it (*.jpg before *.png).
+        Assert.True(objDraw._Change_SelectedImage("blue.png"))
         GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lsv, _
-            {New DragEventArgs(New DataObject(DataFormats.FileDrop, {strDrop & "red.png"}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
-        Assert.Contains("red.png", objDraw.letImageNames)
+            {New DragEventArgs(New DataObject(DataFormats.FileDrop, {strDrop & "red.jpg"}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Assert.Contains("red.jpg", objDraw.letImageNames)
         Assert.Equal(3, lsv.Items.Count)
+        Assert.Equal("blue.png", objDraw.letImageNames(objDraw.letSelectedImageIndex))
 
         ' A file whose name is already in the folder is kept as it is, on both lists.
         For Each lsvDrop As ListView In {lsv, objDraw.Controls.Find("lsvStamp", True)(0), lsv}
             GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lsvDrop, _
-                {New DragEventArgs(New DataObject(DataFormats.FileDrop, {strDrop & "red.png"}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+                {New DragEventArgs(New DataObject(DataFormats.FileDrop, {strDrop & "red.jpg"}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
         Next
         Assert.Equal(3, lsv.Items.Count)
-        Assert.Contains("red.png", objDraw.letStampNames)
+        Assert.Contains("red.jpg", objDraw.letStampNames)
         frm.Dispose()
         Directory.Delete(strDrop, True)
         Directory.Delete(strPath, True)

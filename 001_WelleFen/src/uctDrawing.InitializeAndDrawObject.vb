@@ -400,9 +400,15 @@ Partial Public Class uctDrawing
         Dim filesall() As String
         Dim i, j As Integer
         Dim Newfile As String
+        ' The chosen image is found again by its file name below, because a file that lists
+        ' before it moves its index.
+        Dim strSelectedImageName As String = ""
 
 
-        If IsNothing(Me.letImageNames) = False Then Me.letImageNames = Nothing
+        If IsNothing(Me.letImageNames) = False Then
+            strSelectedImageName = Me.letImageNames(Me.letSelectedImageIndex)
+            Me.letImageNames = Nothing
+        End If
 
         'ファイル配列の作成
         ReDim Me.letImageNames(0)
@@ -434,6 +440,7 @@ Partial Public Class uctDrawing
 
             End If
         Next
+        If Array.IndexOf(Me.letImageNames, strSelectedImageName) > -1 Then Me.letSelectedImageIndex = Array.IndexOf(Me.letImageNames, strSelectedImageName)
 
         intImageIndex = 0
         m_imgImageList.Images.Clear()
@@ -490,8 +497,13 @@ Partial Public Class uctDrawing
         Dim filesall() As String
         Dim i, j As Integer
         Dim Newfile As String
+        ' The chosen stamp is found again by its file name, as the chosen image is.
+        Dim strSelectedStampName As String = ""
 
-        If IsNothing(Me.letStampNames) = False Then Me.letStampNames = Nothing
+        If IsNothing(Me.letStampNames) = False Then
+            strSelectedStampName = Me.letStampNames(Me.letSelectedStampIndex)
+            Me.letStampNames = Nothing
+        End If
 
         'ファイル配列の作成
         ReDim Me.letStampNames(0)
@@ -517,6 +529,7 @@ Partial Public Class uctDrawing
                 Me.letStampNames(j) = Me.letStampNames(j).Replace(Me.letStampPath, "")
             End If
         Next
+        If Array.IndexOf(Me.letStampNames, strSelectedStampName) > -1 Then Me.letSelectedStampIndex = Array.IndexOf(Me.letStampNames, strSelectedStampName)
 
 
         intImageIndex = 0

@@ -215,7 +215,6 @@ Partial Public Class uctDrawing
         Next
 
         If nCount > 0 Then
-            letImageNames = Nothing
             sSetting_ImageFiles()
         Else
             ' The warning appears only when nothing was copied. A partly valid drop shows no
@@ -270,7 +269,6 @@ Partial Public Class uctDrawing
         Next
 
         If nCount > 0 Then
-            letStampNames = Nothing
             sSetting_StampFiles()
         Else
             clsCom._MsgWrn("有効なファイル(BMP、JPEG、PNG)ではありません。", "")

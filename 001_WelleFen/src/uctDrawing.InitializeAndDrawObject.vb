@@ -440,7 +440,8 @@ Partial Public Class uctDrawing
 
             End If
         Next
-        If Array.IndexOf(Me.letImageNames, strSelectedImageName) > -1 Then Me.letSelectedImageIndex = Array.IndexOf(Me.letImageNames, strSelectedImageName)
+        Dim intSelectedImageIndex As Integer = Array.IndexOf(Me.letImageNames, strSelectedImageName)
+        If intSelectedImageIndex > -1 Then Me.letSelectedImageIndex = intSelectedImageIndex
 
         intImageIndex = 0
         m_imgImageList.Images.Clear()
@@ -529,7 +530,8 @@ Partial Public Class uctDrawing
                 Me.letStampNames(j) = Me.letStampNames(j).Replace(Me.letStampPath, "")
             End If
         Next
-        If Array.IndexOf(Me.letStampNames, strSelectedStampName) > -1 Then Me.letSelectedStampIndex = Array.IndexOf(Me.letStampNames, strSelectedStampName)
+        Dim intSelectedStampIndex As Integer = Array.IndexOf(Me.letStampNames, strSelectedStampName)
+        If intSelectedStampIndex > -1 Then Me.letSelectedStampIndex = intSelectedStampIndex
 
 
         intImageIndex = 0
